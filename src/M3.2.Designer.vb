@@ -1,0 +1,55 @@
+Partial Class M3
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents LabelVideoSplit As System.Windows.Forms.Label
+    Friend WithEvents LabelAdvVidWide As System.Windows.Forms.Label
+    Friend WithEvents LabelAdvVAbit As System.Windows.Forms.Label
+    Friend WithEvents LabelAdvVAchan As System.Windows.Forms.Label
+    Friend WithEvents ComboAdvVidWide As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboAdvVAchan As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelAdvVidCodec As System.Windows.Forms.Label
+    Friend WithEvents ComboVidCodec As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelAdvVidBitrate As System.Windows.Forms.Label
+    Friend WithEvents CheckAdvCartoon As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckAdvNormal As System.Windows.Forms.CheckBox
+    Friend WithEvents TrackVidBitrate As System.Windows.Forms.TrackBar
+    Friend WithEvents TrackVidABitrate As System.Windows.Forms.TrackBar
+    Friend WithEvents GroupAdv As System.Windows.Forms.GroupBox
+    Friend WithEvents CheckBoxAdvOverride As System.Windows.Forms.CheckBox
+    Friend WithEvents TabPageBasic As System.Windows.Forms.TabPage
+    Friend WithEvents GroupPrefs As System.Windows.Forms.GroupBox
+    Friend WithEvents TextBoxDest As System.Windows.Forms.TextBox
+    Friend WithEvents ButtonTemp As System.Windows.Forms.Button
+    Friend WithEvents LabelTemp As System.Windows.Forms.Label
+    Friend WithEvents LabelDest As System.Windows.Forms.Label
+    Friend WithEvents CheckBoxDest As System.Windows.Forms.CheckBox
+    Friend WithEvents ButtonDestBrowse As System.Windows.Forms.Button
+    Friend WithEvents TextBoxTemp As System.Windows.Forms.TextBox
+    Friend WithEvents GroupPhone As System.Windows.Forms.GroupBox
+    Friend WithEvents PhoneLabel As System.Windows.Forms.Label
+    Friend WithEvents GroupMovie As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupMusicPref As System.Windows.Forms.GroupBox
+    Friend WithEvents LabelMusicFormat As System.Windows.Forms.Label
+    Friend WithEvents RadioAAC As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioMP3 As System.Windows.Forms.RadioButton
+    Friend WithEvents ComboMusic As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelMusicQual As System.Windows.Forms.Label
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents ComboMovie As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelMovieQual As System.Windows.Forms.Label
+    Friend WithEvents ButtonTempReset As System.Windows.Forms.Button
+    Friend WithEvents ButtonDestReset As System.Windows.Forms.Button
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents GroupBoxAdvMusic As System.Windows.Forms.GroupBox
+    Friend WithEvents LabelMusicCodec As System.Windows.Forms.Label
+    Friend WithEvents ComboMusicCodec As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelMusicBitrate As System.Windows.Forms.Label
+    Friend WithEvents LabelAdvMusicBitrate As System.Windows.Forms.Label
+    Friend WithEvents TrackMusicBitrate As System.Windows.Forms.TrackBar
+    Friend WithEvents TextBoxMusicBitrate As System.Windows.Forms.TextBox
+    Friend WithEvents LabelMusicBitDist As System.Windows.Forms.Label
+    Friend WithEvents ComboMusicBitDist As System.Windows.Forms.ComboBox
+    Friend WithEvents TextMusicArtist As System.Windows.Forms.TextBox
+    Friend WithEvents LabelMusicArtist As System.Windows.Forms.Label
+    Friend WithEvents TextMusicTrack As System.Windows.Forms.TextBox
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class M3
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,201 @@
+Imports System.IO
+Imports System.Text
+Imports System.Math
+Imports Microsoft.Win32
+Partial Public Class M3
+    Inherits System.Windows.Forms.Form
+
+    Sub CheckNero()
+        If Not IO.File.Exists(Userdir & "\Nero\neroAacEnc.exe") Then
+            If MsgBox("This program requires the Nero AAC encoder to process videos and music.  The encoder can be downloaded and installed automatically, but first you must agree to the Nero EULA." & vbCr & _
+        vbCr & "Would you like to install the nero codec automatically?" & vbCr & vbCr & "Alternatively, you can click No here to download the codec in your browser manually.  You must then tell M3 the location of NeroDigitalAudio.zip on your computer.", _
+       MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                If IO.File.Exists(Path.GetTempPath & "\neroaacenc.zip") Then Kill(Path.GetTempPath & "\neroaacenc.zip")
+                Dim dia As New DialogNero
+                dia.ShowDialog()
+                If dia.DialogResult = DialogResult.OK Then
+                    strDLurl = dia.TheUrl
+                    strDLfile = Path.GetTempPath & "\neroaacenc.zip"
+                    If IO.File.Exists(Path.GetTempPath & "\nerourl.txt") Then Kill(Path.GetTempPath & "\nerourl.txt")
+                    IO.File.WriteAllText(Path.GetTempPath & "\nerourl.txt", dia.TheUrl)
+                    Dim dl As New DialogDL
+                    dl.ShowDialog()
+                    dl.Dispose()
+                End If
+            Else
+                Process.Start("http://www.nero.com/nerodigital/eng/down-ndaudio.php")
+                OpenFileDialog1.Title = "Browse to neroaacenc.zip"
+                OpenFileDialog1.Filter = "Zip files (*.zip) |*.zip"
+                OpenFileDialog1.FilterIndex = 1
+                OpenFileDialog1.FileName = ""
+                OpenFileDialog1.ShowDialog()
+                If Not OpenFileDialog1.FileName = Nothing Then
+                    If OpenFileDialog1.CheckFileExists Then
+                        If Not InStr(OpenFileDialog1.FileName, "NeroDigital") = 0 Then FileCopy(OpenFileDialog1.FileName, Path.GetTempPath & "\neroaacenc.zip")
+                    End If
+                End If
+            End If
+            If IO.File.Exists(Path.GetTempPath & "\neroaacenc.zip") Then
+                ChDir(Homedir)
+                Dim sCommandLine As String
+                sCommandLine = "bin\unzip.exe -o """ & Path.GetTempPath & "\neroaacenc.zip"" -d """ & Path.GetTempPath & """"
+                sCommandLine = Mid(sCommandLine, 1, sCommandLine.Length - 2)
+                sCommandLine &= """"
+                Shell(sCommandLine, AppWinStyle.Hide, True)
+
+                FileCopy(Path.GetTempPath & "\win32\neroAacEnc.exe", Userdir & "\nero\neroAacEnc.exe")
+                FileCopy(Path.GetTempPath & "\win32\neroAacEnc_SSE2.exe", Userdir & "\nero\neroAacEnc_SSE2.exe")
+                Try
+                    Kill(Path.GetTempPath & "\win32\*")
+                    RmDir(Path.GetTempPath & "\win32")
+                Catch
+                End Try
+            End If
+            CheckNero()
+        Else
+            bNero = True
+        End If
+    End Sub
+    Sub CheckUpdate()
+
+        Dim objCheck As New Net.WebClient
+        Try
+            objCheck.DownloadFile("http://updates.example/w900i/m3-version.txt", Path.GetTempPath & "\m3-version.txt")
+        Catch
+            Exit Sub
+        End Try
+        Dim versionLines() As String
+        versionLines = IO.File.ReadAllLines(Path.GetTempPath & "\m3-version.txt")
+        If CInt(Trim(versionLines(0))) > version Then
+            Dim answer As Microsoft.VisualBasic.MsgBoxResult = MsgBox("A new version of M3 is available, would you like to upgrade now?", MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.SystemModal, "M³ Updater")
+            If answer = MsgBoxResult.Yes Then
+                If MsgBox("would you like M3 to download this update automatically?" & vbCrLf & vbCrLf & _
+                    "If you click no, the download will start in your default web browser and you must manually install it.", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                    strDLurl = versionLines(1)
+                    strDLfile = Path.GetTempPath & "\m3-update.exe"
+                    Dim dl As New DialogDL
+                    dl.ShowDialog()
+                    dl.Dispose()
+                    objCheck.Dispose()
+                    Process.Start(strDLfile)
+                Else
+                    Process.Start(versionLines(1))
+                End If
+                Dim x As New MethodInvoker(AddressOf Me.Close)
+                Me.Invoke(x)
+            End If
+
+        End If
+
+    End Sub
+    Sub CheckQT()
+        Dim yup As Boolean = False
+        Dim key As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Apple Computer, Inc.\QuickTime")
+        If Not key Is Nothing Then
+            Dim test As String
+            Try
+                test = key.GetValue("InstallDir").ToString
+                test = test & "\QuickTimePlayer.exe"
+                If IO.File.Exists(test) Then yup = True
+            Catch
+            End Try
+        End If
+        key = Registry.LocalMachine.OpenSubKey("Software\QTAlternative")
+        If Not key Is Nothing Then
+            Dim test As String
+            Try
+                test = key.GetValue("installdir").ToString
+                test = test & "\QuickTimePlayer.exe"
+                If IO.File.Exists(test) Then yup = True
+            Catch
+            End Try
+        End If
+
+        If Not yup Then
+            MsgBox("This software requires Apple Quicktime to convert MOV, MP4, and FLV files, and it does not appear to be installed on your computer." & vbCrLf & vbCrLf & _
+                   "M3 will now open the Quicktime website in your browser, where it can be downloaded free of charge.", , "Quicktime Required")
+            Process.Start("http://www.apple.com/quicktime/")
+        Else
+            bQT = True
+        End If
+    End Sub
+
+    Sub CheckFFDshow()
+        If IO.File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & "\ffdshow\ffdshow.ax") = False Then
+            If MsgBox("It's possible a needed codec is not available on your computer." & vbCrLf & vbCrLf & _
+                      "While you can install a different codec for every kind of video format, or so called 'codec packs' that try to achieve that, that can cause even more issues.  Instead it is suggested to use a single codec that supports many formats called ffdshow.  M3 can open the link to download ffdshow in your browser.  Would you like to install it now? (recommended)" & vbCrLf & vbCrLf & _
+                      "(Note:  ffdshow can be removed at any time through it's start menu entry)", MsgBoxStyle.YesNo, "Unable to Decode Video") = MsgBoxResult.Yes Then
+                Process.Start("http://www.afterdawn.com/software/video_software/codecs_and_filters/ffdshow.cfm/rev__610__20061201")
+                MsgBox("Click Ok once FFDshow is installed, and M3 will retry converting your video.")
+                ProcessVid(Files(n).strSourceFile)
+            End If
+        End If
+    End Sub
+
+    Sub checkDVRMStb()
+        Dim key As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\DVRMSToolbox")
+        If Not key Is Nothing Then
+            Dim test As String
+            Try
+                test = key.GetValue("InstallDir").ToString
+                If IO.File.Exists(test & "\DVRMStoMPEG.exe") Then PrefsAll.strDVRMStoolPath = test
+            Catch
+            End Try
+        End If
+    End Sub
+    Sub CheckVobRun()
+        If IO.File.Exists(Userdir & "\runvobsub.exe") = False Then
+            Try
+                FileCopy(System.Environment.SystemDirectory & "\rundll32.exe", Userdir & "\RunVobSub.exe")
+            Catch ex As Exception
+                MsgBox(ex.ToString + vbCrLf + vbCrLf + "Couldn't copy rundll32, please report the bug.")
+            End Try
+        End If
+    End Sub
+
+    Sub SelectProcess(ByVal sFileIn As String)
+        ButtonRun.Text = "Cancel Conversion"
+        If Files(n).bIsDVD Then
+            If Files(n).DVD.bUseSubs Then
+                ProgressFile.Maximum = 10
+            Else : ProgressFile.Maximum = 9
+            End If
+            ProcessDVD()
+        End If
+        If Files(n).bIsDVD = False Then Files(n).MediaInfo()
+
+        If Files(n).bHasVideo Then
+            If Not Files(n).bIsDVD Then
+                ProgressFile.Maximum = 6
+                If Not Files(n).Prefs.bNormal Then ProgressFile.Maximum = 5
+            End If
+            ProcessVid(sFileIn)
+        End If
+
+        If Files(n).bIsCD = True Then
+            ProgressFile.Maximum = 6
+            ProcessCD()
+        End If
+
+        If Files(n).bHasVideo = False AndAlso Files(n).bHasAudio = True Or Files(n).strFileExtension = ".mp3" Then
+
+            ProgressFile.Maximum = 6
+            ProcessMusic(sFileIn)
+        End If
+    End Sub
+
+    Sub ProcessCD()
+        ProgressFile.Increment(1)
+        If IO.File.Exists(Files(n).Prefs.strTempPath & "\ripped.wav") Then Kill(Files(n).Prefs.strTempPath & "\ripped.wav")
+        LabelCurProc.Text = "Ripping CD audio track " & Files(n).iTrackNumber & "..."
+        sProc = "cdda2wav"
+        Dim sCommandLineC As String = " /c bin\cdda2wav.exe -D " & Files(n).strCDdrive & " -t " & Files(n).iTrackNumber & " " & """" & _
+        Files(n).Prefs.strTempPath & "\ripped.wav" & """"
+        DebugCommand("cmd.exe" & sCommandLineC)
+        ProcessRunner("cmd.exe", sCommandLineC)
+        If IO.File.Exists(Files(n).Prefs.strTempPath & "\ripped.wav") Then
+            Files(n).strSourceFile = Files(n).Prefs.strTempPath & "\ripped.wav"
+            Files(n).strFileExtension = ".wav"
+        End If
+    End Sub
+End Class
