@@ -262,6 +262,72 @@ End Class
             Public bAC3wav As Boolean
         End Class
 
+        Public Class Preferences  'Values to hold the user's settings, saved in Userdir\prefs.ini as name=value lines
+            Public strOutPath As String  'Folder the finished files are copied to
+            Public strTempPath As String  'Folder for the working files
+            Public iProfile As Integer  'Index of the phone profile
+            Public bOpenOutPath As Boolean  'Open the output folder when the run ends
+            Public iMusicCodec As Integer
+            Public iMusicBitrate As Integer
+            Public iVideoBitrate As Integer
+            Public iVideoCodec As Integer
+            Public iWidescreen As Integer
+            Public bXvidCartoon As Boolean
+            Public iVideoAudBitrate As Integer
+            Public iVideoAudChan As Integer
+            Public bNormal As Boolean
+            Public iVideoSplit As Integer
+            Public iVideoResX As Integer
+            Public iVideoResY As Integer
+            Public ivideoFps As Integer
+            Public bMusicCBR As Boolean
+            Public iMusicNormal As Integer
+            Public iMusicNormalDb As Integer
+            Public b2Pass As Boolean
+            Public i2PassMax As Integer
+            Public ivideoAudCodec As Integer
+            Public iVidSharpen As Integer
+            Public bFFT As Boolean
+            Public bMusicRename As Boolean
+            Public bCSS As Boolean
+            Public strProfName As String
+            Public iMovieSubProf As Integer
+            Public iMusicSubProf As Integer
+            Public iRecFormat As Integer
+            Public strRecPath As String
+            Public bDVRMStool As Boolean
+            Public bDontOverwrite As Boolean
+            Public bAppendProf As Boolean
+            Public strDVRMStoolPath As String
+            Public bDRC As Boolean
+
+            ''' <summary>
+            ''' Writes every field as name=value, after the running version.
+            ''' </summary>
+            Sub SavePrefs()
+                Dim writer As IO.TextWriter = IO.File.CreateText(M3.Userdir & "\prefs.ini")
+                writer.WriteLine("version=" & M3.version)
+                For Each f As Reflection.FieldInfo In GetType(Preferences).GetFields()
+                    writer.WriteLine(f.Name & "=" & Convert.ToString(f.GetValue(Me)))
+                Next
+                writer.Close()
+            End Sub
+
+            ''' <summary>
+            ''' Reads the lines SavePrefs writes; names it does not know are passed over.
+            ''' </summary>
+            Sub LoadPrefs()
+                Dim f As Reflection.FieldInfo
+                For Each line As String In IO.File.ReadAllLines(M3.Userdir & "\prefs.ini")
+                    Dim setting() As String = Split(line, "=", 2)
+                    If setting.Length < 2 Then Continue For
+                    If setting(0) = "version" Then M3.PrefsVersion = setting(1)
+                    f = GetType(Preferences).GetField(setting(0))
+                    If f IsNot Nothing Then f.SetValue(Me, Convert.ChangeType(setting(1), f.FieldType))
+                Next
+            End Sub
+        End Class
+
         Partial Public Class File
             Public strSourceFile As String  'The complete pathname of the unaltered source file. May not be the same as the input stream. (Video.mpg, Song.mp3)
             Public strFileName As String  'The name of the input stream file, minus path and extension. (Video)

@@ -123,22 +123,22 @@ Partial Public Class M3
         ChDir(Homedir)
         ' Prefs found in the install folder are copied to Userdir and then deleted, so only the
         ' Userdir copy is read afterwards. The copy must come before the Kill.
-        If File.Exists(Homedir & "\" & "prefs.ini") = True Then 'v0.5.7.0
+        If IO.File.Exists(Homedir & "\" & "prefs.ini") = True Then 'v0.5.7.0
             FileCopy(Homedir & "\" & "prefs.ini", Userdir & "\prefs.ini")
             Kill(Homedir & "\" & "prefs.ini")
         End If
-        If File.Exists(Userdir & "\" & "prefs.ini") = False Then
+        If IO.File.Exists(Userdir & "\" & "prefs.ini") = False Then
             'Set Basic Prefs Tab to default values
             TextBoxDest.Text = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\My Mobile Media"
             ' File.Exists is false for a folder, so this always calls CreateDirectory.
             ' CreateDirectory leaves an existing folder as it is.
-            If Not File.Exists(TextBoxDest.Text) Then Directory.CreateDirectory(TextBoxDest.Text)
+            If Not IO.File.Exists(TextBoxDest.Text) Then Directory.CreateDirectory(TextBoxDest.Text)
             ComboProfiles.SelectedIndex = 2
             CheckBoxDest.Checked = True
             'v0.5.5.0 (Prefs is set-up to use temp path if none is selected, but for remembering the
             '           users choice in the GUI is better to have a valid IO.Path.GetTempPath
             TextBoxTemp.Text = IO.Path.GetTempPath() & "M3"
-            If Not File.Exists(TextBoxTemp.Text) Then Directory.CreateDirectory(TextBoxTemp.Text)
+            If Not IO.File.Exists(TextBoxTemp.Text) Then Directory.CreateDirectory(TextBoxTemp.Text)
             'Set Media Tab to default values
             TrackVidBitrate.Value = 325
             ' The text box is set from the trackbar after its Value is assigned, so it shows the
@@ -237,9 +237,9 @@ Partial Public Class M3
             ' The log path is Userdir followed directly by the file name, with no backslash added.
             ' The old log is deleted and AppendText creates a new one, so each run starts a fresh
             ' file.
-            If File.Exists(Userdir & "Lastrun.log") = True Then Kill(Userdir & "Lastrun.log")
+            If IO.File.Exists(Userdir & "Lastrun.log") = True Then Kill(Userdir & "Lastrun.log")
             'Delete any existing debug file and start fresh
-            oDebug = File.AppendText(Userdir & "Lastrun.log")
+            oDebug = IO.File.AppendText(Userdir & "Lastrun.log")
             oDebug.WriteLine("M3" & version)
             oDebug.WriteLine()
             oDebug.WriteLine("M3 is installed at:")
@@ -355,7 +355,7 @@ Partial Public Class M3
         oDebug.WriteLine()
         ' ReadAllLines throws if mp4info.txt was not written. Nothing here catches it, so it
         ' reaches the caller.
-        mp4Info = File.ReadAllLines(Files(n).Prefs.strTempPath & "\mp4info.txt")
+        mp4Info = IO.File.ReadAllLines(Files(n).Prefs.strTempPath & "\mp4info.txt")
         ' The upper bound of Length - 2 leaves out the file's last line. An empty file runs no
         ' iterations.
         For mp4 As Integer = 0 To mp4Info.GetLength(0) - 2
@@ -372,12 +372,12 @@ Partial Public Class M3
 
     Public Sub DebugAVS()
         Dim sAvsContents As String
-        If File.Exists(Files(n).Prefs.strTempPath & "\temp.avs") = True Then
+        If IO.File.Exists(Files(n).Prefs.strTempPath & "\temp.avs") = True Then
             ChDir(Homedir)
             oDebug.WriteLine()
             oDebug.WriteLine("temp.avs contents for this file:")
             oDebug.WriteLine()
-            sAvsContents = File.ReadAllText(Files(n).Prefs.strTempPath & "\temp.avs")
+            sAvsContents = IO.File.ReadAllText(Files(n).Prefs.strTempPath & "\temp.avs")
             Dim sarray() As String
             sarray = Split(sAvsContents, vbCrLf)
             ' Splitting text that ends in vbCrLf leaves an empty last element. The loop stops

@@ -184,6 +184,9 @@ Partial Public Class M3
         End If
     End Sub
 
+    Sub ProcessDVD()
+    End Sub
+
     Sub ProcessCD()
         ProgressFile.Increment(1)
         If IO.File.Exists(Files(n).Prefs.strTempPath & "\ripped.wav") Then Kill(Files(n).Prefs.strTempPath & "\ripped.wav")

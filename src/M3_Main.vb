@@ -812,7 +812,7 @@ Partial Public Class M3
         ' full.
         ComboProfiles.SelectedIndex = PrefsAll.iProfile
 
-        If File.Exists(System.IO.Path.GetTempPath & "\m3-version.txt") Then
+        If IO.File.Exists(System.IO.Path.GetTempPath & "\m3-version.txt") Then
             Kill(IO.Path.GetTempPath & "\m3-version.txt")
         End If
 
@@ -829,9 +829,9 @@ Partial Public Class M3
         ' version.
         If CInt(PrefsVersion) < version Then
 
-            strmessage = File.ReadAllText(Homedir & "\Licenses\Update.txt")
+            strmessage = IO.File.ReadAllText(Homedir & "\Licenses\Update.txt")
             MsgBox(strmessage, , "M3 Version " & version & " Information")
-            strmessage = File.ReadAllText(Homedir & "\Licenses\Update2.txt")
+            strmessage = IO.File.ReadAllText(Homedir & "\Licenses\Update2.txt")
             MsgBox(strmessage, , "M3 Version " & version & " Information")
 
         End If
@@ -888,10 +888,10 @@ Partial Public Class M3
 
         ' Profile pictures are looked up in the install folder first, then the user folder, then
         ' the built-in image.
-        If File.Exists(Homedir & "\profiles\" & profiles(Pn).strName & ".jpg") Then
+        If IO.File.Exists(Homedir & "\profiles\" & profiles(Pn).strName & ".jpg") Then
             PictureBoxProf.ImageLocation = Homedir & "\profiles\" & profiles(Pn).strName & ".jpg"
 
-        ElseIf File.Exists(Userdir & "\profiles\" & profiles(Pn).strName & ".jpg") Then
+        ElseIf IO.File.Exists(Userdir & "\profiles\" & profiles(Pn).strName & ".jpg") Then
             PictureBoxProf.ImageLocation = Userdir & "\profiles\" & profiles(Pn).strName & ".jpg"
 
         Else
@@ -947,7 +947,7 @@ Partial Public Class M3
 
                 ' An existing profile of the same file name is never overwritten; the user is
                 ' asked to rename instead.
-                If Not File.Exists(Userdir & "\profiles\" & fi.Name) Then
+                If Not IO.File.Exists(Userdir & "\profiles\" & fi.Name) Then
 
                     FileCopy(OpenFileDialog1.FileName, Userdir & "\profiles\" & fi.Name)
 
