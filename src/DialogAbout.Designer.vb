@@ -38,7 +38,7 @@ Partial Class DialogAbout
         Me.LabelText.Name = "LabelText"
         Me.LabelText.Size = New System.Drawing.Size(340, 165)
         Me.LabelText.TabIndex = 1
-        Me.LabelText.Text = "M³ - Movies & Music for your Mobile" & vbNewLine & vbNewLine & "Converts videos, music, DVD titles and CD tracks into files your phone can play." & vbNewLine & vbNewLine & "M3 is free software. If you find it useful, please consider a donation."
+        Me.LabelText.Text = "M³ - Movies && Music for your Mobile" & vbNewLine & vbNewLine & "Converts videos, music, DVD titles and CD tracks into files your phone can play." & vbNewLine & vbNewLine & "M3 is free software. If you find it useful, please consider a donation."
         '
         'DialogAbout
         '

@@ -33,7 +33,7 @@ Public Class DialogProfiles
     Public Sub GetProfiles()
         profiles = Nothing
         bDefault = True
-        loadprofiles(homedir & "\profiles")
+        loadprofiles(homedir & "\Profiles")
         iStartuser = profiles.Length
         bDefault = False
         loadprofiles(profdir)
@@ -589,7 +589,7 @@ Public Class DialogProfiles
                 End If
             Next
             ' Get base profile directory
-            Dim profdir As String = homedir & "\profiles"
+            Dim profdir As String = homedir & "\Profiles"
             ' This local profdir shadows the shared field. Default bases are read from the install
             ' folder; the copy always goes to the shared user folder.
             If Not (profiles(ComboNewProf.SelectedIndex).bDefault) Then profdir = DialogProfiles.profdir

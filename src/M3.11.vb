@@ -273,7 +273,7 @@ Partial Public Class M3
             SelectProcess(Files(n).strSourceFile)
             ProgressTotal.Increment(1)
         Next
-        If CheckBoxDest.Checked = True Then If ListBoxFiles.Items.Count > 0 Then Process.Start("""" & PrefsAll.strOutPath & "\""")
+        If CheckBoxDest.Checked = True Then If ListBoxFiles.Items.Count > 0 Then Process.Start("explorer.exe", """" & PrefsAll.strOutPath & """")
         ButtonRun.Text = "Convert Files"
         EnableControls()
         ClearProgressBars()

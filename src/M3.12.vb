@@ -97,20 +97,20 @@ Partial Public Class M3
         i = n
         fswr.WriteLine("source file: " & Files(i).strSourceFile)
         fswr.Flush()
-        If Not Directory.Exists(Files(i).Prefs.strTempPath & "\Trans") Then
-            Directory.CreateDirectory(Files(i).Prefs.strTempPath & "\Trans")
+        If Not Directory.Exists(Files(i).Prefs.strTempPath & "\trans") Then
+            Directory.CreateDirectory(Files(i).Prefs.strTempPath & "\trans")
         End If
         Try
             sProc = "ogmdemuxer"
             bOGMkill = True
-            Dim args As String = " all """ & Files(i).strSourceFile & """ --output-path """ & Files(i).Prefs.strTempPath & "\Trans"" -p"
+            Dim args As String = " all """ & Files(i).strSourceFile & """ --output-path """ & Files(i).Prefs.strTempPath & "\trans"" -p"
             fswr.WriteLine("bin\ogmdemuxer.exe" & args)
             fswr.Flush()
             ProcessRunner("bin\ogmdemuxer.exe", args)
             bOGMkill = False
             fswr.WriteLine("getting ogmdemux output file list")
             fswr.Flush()
-            Dim dinf As New System.IO.DirectoryInfo(Files(i).Prefs.strTempPath & "\Trans")
+            Dim dinf As New System.IO.DirectoryInfo(Files(i).Prefs.strTempPath & "\trans")
             Dim dfilelist() As System.IO.FileInfo
             dfilelist = dinf.GetFiles()
             If dfilelist Is Nothing = False Then
@@ -277,12 +277,12 @@ Partial Public Class M3
             sProc = "ogmdemuxer"
             bOGMkill = False
             Dim args As String, sProcCmd As String
-            args = " tracks """ & Files(n).strSourceFile & """ --output-path """ & Files(n).Prefs.strTempPath & "\Trans"" -p"
+            args = " tracks """ & Files(n).strSourceFile & """ --output-path """ & Files(n).Prefs.strTempPath & "\trans"" -p"
             sProcCmd = "bin\ogmdemuxer.exe" & args
             DebugCommand(sProcCmd)
             ProcessRunner("bin\ogmdemuxer.exe", args)
 
-            Dim dinf As New System.IO.DirectoryInfo(Files(n).Prefs.strTempPath & "\Trans"), flist() As System.IO.FileInfo, fi As Integer
+            Dim dinf As New System.IO.DirectoryInfo(Files(n).Prefs.strTempPath & "\trans"), flist() As System.IO.FileInfo, fi As Integer
             flist = dinf.GetFiles(Files(n).strFileName & ".*")
             If Not flist Is Nothing Then
                 For fi = 0 To flist.Length - 1

@@ -237,9 +237,9 @@ Partial Public Class M3
             ' The log path is Userdir followed directly by the file name, with no backslash added.
             ' The old log is deleted and AppendText creates a new one, so each run starts a fresh
             ' file.
-            If IO.File.Exists(Userdir & "Lastrun.log") = True Then Kill(Userdir & "Lastrun.log")
+            If IO.File.Exists(Userdir & "lastrun.log") = True Then Kill(Userdir & "lastrun.log")
             'Delete any existing debug file and start fresh
-            oDebug = IO.File.AppendText(Userdir & "Lastrun.log")
+            oDebug = IO.File.AppendText(Userdir & "lastrun.log")
             oDebug.WriteLine("M3" & version)
             oDebug.WriteLine()
             oDebug.WriteLine("M3 is installed at:")

@@ -43,8 +43,8 @@ Partial Public Class M3
                 sCommandLine &= """"
                 Shell(sCommandLine, AppWinStyle.Hide, True)
 
-                FileCopy(Path.GetTempPath & "\win32\neroAacEnc.exe", Userdir & "\nero\neroAacEnc.exe")
-                FileCopy(Path.GetTempPath & "\win32\neroAacEnc_SSE2.exe", Userdir & "\nero\neroAacEnc_SSE2.exe")
+                FileCopy(Path.GetTempPath & "\win32\neroAacEnc.exe", Userdir & "\Nero\neroAacEnc.exe")
+                FileCopy(Path.GetTempPath & "\win32\neroAacEnc_SSE2.exe", Userdir & "\Nero\neroAacEnc_SSE2.exe")
                 Try
                     Kill(Path.GetTempPath & "\win32\*")
                     RmDir(Path.GetTempPath & "\win32")
@@ -144,7 +144,7 @@ Partial Public Class M3
         End If
     End Sub
     Sub CheckVobRun()
-        If IO.File.Exists(Userdir & "\runvobsub.exe") = False Then
+        If IO.File.Exists(Userdir & "\RunVobSub.exe") = False Then
             Try
                 FileCopy(System.Environment.SystemDirectory & "\rundll32.exe", Userdir & "\RunVobSub.exe")
             Catch ex As Exception

@@ -776,7 +776,7 @@ Partial Public Class M3
         Homedir = Application.StartupPath
         Userdir = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\M3\"
 
-        NeroEnc = Userdir & "\nero\neroaacenc.exe"
+        NeroEnc = Userdir & "\Nero\neroAacEnc.exe"
 
         ' User directories are created before the profiles and prefs that are read from them.
         createUserDirs()
@@ -888,11 +888,11 @@ Partial Public Class M3
 
         ' Profile pictures are looked up in the install folder first, then the user folder, then
         ' the built-in image.
-        If IO.File.Exists(Homedir & "\profiles\" & profiles(Pn).strName & ".jpg") Then
-            PictureBoxProf.ImageLocation = Homedir & "\profiles\" & profiles(Pn).strName & ".jpg"
+        If IO.File.Exists(Homedir & "\Profiles\" & profiles(Pn).strName & ".jpg") Then
+            PictureBoxProf.ImageLocation = Homedir & "\Profiles\" & profiles(Pn).strName & ".jpg"
 
-        ElseIf IO.File.Exists(Userdir & "\profiles\" & profiles(Pn).strName & ".jpg") Then
-            PictureBoxProf.ImageLocation = Userdir & "\profiles\" & profiles(Pn).strName & ".jpg"
+        ElseIf IO.File.Exists(Userdir & "\Profiles\" & profiles(Pn).strName & ".jpg") Then
+            PictureBoxProf.ImageLocation = Userdir & "\Profiles\" & profiles(Pn).strName & ".jpg"
 
         Else
             PictureBoxProf.Image = My.Resources.k800
@@ -947,9 +947,9 @@ Partial Public Class M3
 
                 ' An existing profile of the same file name is never overwritten; the user is
                 ' asked to rename instead.
-                If Not IO.File.Exists(Userdir & "\profiles\" & fi.Name) Then
+                If Not IO.File.Exists(Userdir & "\Profiles\" & fi.Name) Then
 
-                    FileCopy(OpenFileDialog1.FileName, Userdir & "\profiles\" & fi.Name)
+                    FileCopy(OpenFileDialog1.FileName, Userdir & "\Profiles\" & fi.Name)
 
                 Else
 

@@ -1,0 +1,51 @@
+/* Stand-in for the Windows shell's "open" (ShellExecute) of a URL or a folder, preloaded into Mono
+ * by m3-env. Mono 6.8's Process.Start(url) finds xdg-open on PATH but then gives up without
+ * running it; it only runs a program found on PATH under the URL's own name, and it "runs" a
+ * folder as a program. So a URL asked for in stubs/bin is made to appear there, and the run of
+ * such a URL or of a folder becomes a run of xdg-open, the browser stand-in, with it. */
+#define _GNU_SOURCE
+#include <dlfcn.h>
+#include <stdlib.h>
+#include <string.h>
+#include <sys/stat.h>
+#include <unistd.h>
+
+/* A URL looked for as stubs/bin/<url>: the path M3_SHELL_DIR/<scheme>:/... */
+static int is_url(const char *path)
+{
+	const char *dir = getenv("M3_SHELL_DIR");
+	size_t n = dir ? strlen(dir) : 0;
+	return n && strncmp(path, dir, n) == 0 && path[n] == '/' && strstr(path + n + 1, ":/");
+}
+
+int access(const char *path, int mode)
+{
+	int (*real)(const char *, int) = (int (*)(const char *, int))dlsym(RTLD_NEXT, "access");
+	return is_url(path) ? 0 : real(path, mode);
+}
+
+int stat(const char *path, struct stat *st)
+{
+	int (*real)(const char *, struct stat *) = (int (*)(const char *, struct stat *))dlsym(RTLD_NEXT, "stat");
+	if (!is_url(path))
+		return real(path, st);
+	memset(st, 0, sizeof *st);
+	st->st_mode = S_IFREG | 0755;
+	return 0;
+}
+
+int execve(const char *path, char *const argv[], char *const envp[])
+{
+	int (*real)(const char *, char *const[], char *const[]) =
+		(int (*)(const char *, char *const[], char *const[]))dlsym(RTLD_NEXT, "execve");
+	struct stat st;
+	int url = is_url(path);
+	if (url || (stat(path, &st) == 0 && S_ISDIR(st.st_mode))) {
+		static char opener[4096];
+		const char *dir = getenv("M3_SHELL_DIR");
+		strcat(strcpy(opener, dir ? dir : "/usr/bin"), "/xdg-open");
+		char *const args[] = { opener, (char *)(url ? path + strlen(dir) + 1 : path), NULL };
+		return real(opener, args, envp);
+	}
+	return real(path, argv, envp);
+}
