@@ -187,7 +187,7 @@ Partial Public Class M3
                     ' The command runs through the command interpreter so that the > redirection
                     ' writes the report to a file. When bTranscoded is set and the extension is
                     ' not .mov or .flv, strInfoFile stays empty.
-                    sCommand = Environ("comspec") + " /c bin\mediainfo.exe """ + strInfoFile + """ > """ + PrefsAll.strTempPath + "\mediainfo.txt"
+                    sCommand = Environ("comspec") + " /c bin\mediainfo.exe """ + strInfoFile + """ > """ + PrefsAll.strTempPath + "\mediainfo.txt"""
                     Shell(sCommand, AppWinStyle.Hide, True)
                     strTmp = System.IO.File.ReadAllLines(PrefsAll.strTempPath + "\mediainfo.txt")
                     For i As Integer = 0 To strTmp.GetLength(0) - 1 Step 1
