@@ -1,4 +1,5 @@
-' Helpers shared by the tests: a fresh user folder and access to M3's private shared fields.
+' Helpers shared by the tests: a prepared user folder, the main form set up as M3_Shown sets it
+' up (with this folder as Homedir), media made with ffmpeg, and access to M3's private fields.
 ' The tests share M3's shared fields, so they run one at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 Public Module Host
@@ -15,5 +16,78 @@ Public Module Host
         Directory.CreateDirectory(dir)
         SetShared("Userdir", dir & "\")
         Return dir
+    End Function
+
+    ''' <summary>
+    ''' The main form after the start-up steps of M3_Shown, on a new user folder with the Nero
+    ''' encoder installed; output and temp folders inside it.
+    ''' </summary>
+    Public Function NewForm() As M3.M3
+        Dim dir As String = NewUserdir()
+        Directory.CreateDirectory(Path.Combine(dir, "Nero"))
+        File.Copy(Path.Combine(Environment.GetEnvironmentVariable("M3_STUBS"), "nero", "neroAacEnc.exe"), Path.Combine(dir, "Nero", "neroAacEnc.exe"))
+        SetShared("Homedir", AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c))
+        SetShared("NeroEnc", dir & "\Nero\neroAacEnc.exe")
+        SetShared("bPrefsInit", False)
+        SetShared("Files", Nothing)
+        Dim form As New M3.M3
+        form.createUserDirs()
+        form.InitialiseUI()
+        form.PopulateProfiles()
+        form.InitialisePrefs()
+        SetShared("bPrefsInit", True)
+        form.TextBoxDest.Text = Directory.CreateDirectory(Path.Combine(dir, "out")).FullName
+        form.TextBoxTemp.Text = Directory.CreateDirectory(Path.Combine(dir, "temp")).FullName
+        form.CheckBoxDest.Checked = False
+        form.UpdatePrefs()
+        Return form
+    End Function
+
+    Public Sub SelectProfile(ByVal form As M3.M3, ByVal name As String)
+        form.ComboProfiles.SelectedIndex = form.ComboProfiles.Items.IndexOf(name)
+    End Sub
+
+    ''' <summary>Queues files as "Add Files..." does.</summary>
+    Public Sub AddFiles(ByVal form As M3.M3, ByVal ParamArray paths() As String)
+        Dim files As New List(Of M3.M3.File)
+        If GetShared("Files") IsNot Nothing Then files.AddRange(CType(GetShared("Files"), M3.M3.File()))
+        For Each p As String In paths
+            files.Add(New M3.M3.File(p))
+            form.ListBoxFiles.Items.Add(files(files.Count - 1).strFileName)
+        Next
+        SetShared("Files", files.ToArray())
+    End Sub
+
+    ''' <summary>Runs a step of the program, failing the test if it does not end in time.</summary>
+    Public Sub RunFor(ByVal seconds As Integer, ByVal work As Threading.ThreadStart)
+        Dim t As New Threading.Thread(work)
+        t.Start()
+        Assert.True(t.Join(seconds * 1000), "the step did not end in time (a message box may be open)")
+    End Sub
+
+    ''' <summary>A media file made by ffmpeg from its test sources; args are the output options.</summary>
+    Public Function MakeMedia(ByVal name As String, ByVal seconds As Integer, ByVal args As String) As String
+        Dim dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "m3media")).FullName
+        Dim target As String = Path.Combine(dir, name)
+        If Not File.Exists(target) Then
+            Run("ffmpeg", "-v error -y -f lavfi -i testsrc=size=640x480:rate=25:duration=" & seconds & " -f lavfi -i sine=frequency=440:duration=" & seconds & " -ac 2 " & args & " """ & target & """")
+        End If
+        Return target
+    End Function
+
+    Public Function Run(ByVal exe As String, ByVal args As String) As String
+        Dim psi As New Diagnostics.ProcessStartInfo(exe, args)
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        Using p As Diagnostics.Process = Diagnostics.Process.Start(psi)
+            Dim s As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return s
+        End Using
+    End Function
+
+    ''' <summary>ffprobe's value of one entry, such as "stream=width" of the first video stream.</summary>
+    Public Function Probe(ByVal file As String, ByVal entry As String, Optional ByVal stream As String = "v:0") As String
+        Return Run("ffprobe", "-v error -select_streams " & stream & " -show_entries " & entry & " -of csv=p=0 """ & file & """").Trim()
     End Function
 End Module

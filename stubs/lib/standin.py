@@ -3,6 +3,7 @@ ffprobe, and running the real tool under the stand-in's own process name."""
 import ctypes
 import json
 import os
+import re
 import signal
 import subprocess
 import sys
@@ -99,3 +100,25 @@ def mp4_add(out, src, src_args=(), ids=None):
     if code == 0:
         os.replace(tmp, out)
     return code
+
+
+def old_progress(args):
+    """Runs ffmpeg and passes its messages on with the progress time in seconds
+    ("time=130.03"), as the old ffmpeg printed it."""
+    child = subprocess.Popen(['ffmpeg', '-hide_banner', '-nostdin', '-y'] + args, stderr=subprocess.PIPE,
+                             preexec_fn=_die_with_parent)
+    pending = b''
+    while True:
+        chunk = child.stderr.read1(4096)
+        if not chunk:
+            break
+        pending += chunk
+        parts = re.split(rb'([\r\n])', pending)
+        pending = parts.pop()
+        for text, end in zip(parts[0::2], parts[1::2]):
+            text = re.sub(rb'time=(\d+):(\d+):(\d+\.\d+)',
+                          lambda m: b'time=%.2f' % (int(m.group(1)) * 3600 + int(m.group(2)) * 60 + float(m.group(3))), text)
+            sys.stderr.buffer.write(text + end)
+        sys.stderr.flush()
+    sys.stderr.buffer.write(pending)
+    return child.wait()
