@@ -11,7 +11,6 @@ Public Class ProfileTests
         SetShared("profiles", New M3.M3.Profile() {p})
         SetShared("Pn", 0)
         Dim desktop As String = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
-        Directory.CreateDirectory(desktop)
 
         Using form As New M3.M3
             form.SaveProfile()
