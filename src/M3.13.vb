@@ -270,10 +270,10 @@ Partial Public Class M3
         CleanTemp()
     End Sub
     Private Sub TabControl1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
-        ' Tab indices are fixed: 4 is the info tab and 2 is the tag tab. SelectedIndex is -1 when
+        ' Tab indices are fixed: 4 is the info tab and 1 is the tag (Music) tab. SelectedIndex is -1 when
         ' no file is selected.
         If TabControl1.SelectedIndex = 4 Then UpdateInfoTab(ListBoxFiles.SelectedIndex)
-        If TabControl1.SelectedIndex = 2 Then ShowTagInfo(ListBoxFiles.SelectedIndex)
+        If TabControl1.SelectedIndex = 1 Then ShowTagInfo(ListBoxFiles.SelectedIndex)
     End Sub
     Private Sub ButtonClearSelected_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonClearSelected.Click
         Dim a, i As Integer

@@ -11,7 +11,7 @@ Partial Public Class M3
                 .MediaInfo()
                 'If multiple files are selected, then we can't know which MusicTag to display
                 'Also if its video we shouldn't display it either
-                If .bHasAudio AndAlso TabControl1.SelectedIndex = 2 Then
+                If .bHasAudio AndAlso TabControl1.SelectedIndex = 1 Then
                     .MusicTagInfo()
 
                     TextMusicArtist.Text = .strArtist
@@ -445,7 +445,7 @@ Partial Public Class M3
         ComboVidACodec.Items.Add("HE-AAC-v2")
 
         ' Pages are re-added in a fixed order. ShowTagInfo compares TabControl1.SelectedIndex with
-        ' 2, which is the third page added here.
+        ' 1, the Music page added second here.
         TabControl1.TabPages.Clear()
         TabControl1.TabPages.Add(TabPageBasic)
         TabControl1.TabPages.Add(TabPageMusic)

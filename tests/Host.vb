@@ -75,6 +75,13 @@ Public Module Host
         Return target
     End Function
 
+    ''' <summary>A tone made by ffmpeg; args are the output options (codec, tags).</summary>
+    Public Function MakeTone(ByVal name As String, ByVal args As String) As String
+        Dim target As String = Path.Combine(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "m3media")).FullName, name)
+        If Not File.Exists(target) Then Run("ffmpeg", "-v error -y -f lavfi -i sine=frequency=440:duration=3 -ac 2 " & args & " """ & target & """")
+        Return target
+    End Function
+
     Public Function Run(ByVal exe As String, ByVal args As String) As String
         Dim psi As New Diagnostics.ProcessStartInfo(exe, args)
         psi.UseShellExecute = False
