@@ -25,6 +25,7 @@ Partial Public Class M3
         ' The tool paths below are relative ("bin\..."), so they only resolve while the home
         ' directory is current.
         ChDir(Homedir) 'Set the current directory to the home directory
+        If Not Directory.Exists(Files(n).Prefs.strTempPath & "\trans") Then Directory.CreateDirectory(Files(n).Prefs.strTempPath & "\trans")
 
         If Files(n).iDemuxVidTrack > 0 Then
             LabelCurProc.Text = "Extracting MKV video track..."

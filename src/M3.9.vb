@@ -121,7 +121,7 @@ Partial Public Class M3
                 End If
             End If
             If Files(n).strFileExtension = ".mpg" Or Files(n).strFileExtension = ".mpeg" Or Files(n).strFileExtension = ".dat" Then
-                If Files(n).strSourceAudCodec = "AC3" Then
+                If InStr(LCase(Files(n).strSourceAudCodec), "ac3") <> 0 Then
                     ' Later checks in this method read strFileExtension, so relabelling AC3 MPEG
                     ' as .vob sends its audio down the AC3 branch after indexing. The crops and
                     ' AVS are also regenerated under the new extension.

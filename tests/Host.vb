@@ -65,6 +65,29 @@ Public Module Host
         Assert.True(t.Join(seconds * 1000), "the step did not end in time (a message box may be open)")
     End Sub
 
+    ''' <summary>
+    ''' Answers the next dialog of type T the program shows, on the dialog's own thread, as a user
+    ''' would (the answer picks and presses OK).
+    ''' </summary>
+    Public Sub AnswerDialog(Of T As Form)(ByVal answer As Action(Of T))
+        Dim watcher As New Threading.Thread(
+            Sub()
+                For tries As Integer = 1 To 600
+                    Threading.Thread.Sleep(100)
+                    For i As Integer = Application.OpenForms.Count - 1 To 0 Step -1
+                        Dim dlg As T = TryCast(Application.OpenForms(i), T)
+                        If dlg IsNot Nothing AndAlso dlg.Visible Then
+                            Threading.Thread.Sleep(300)
+                            dlg.Invoke(answer, dlg)
+                            Exit Sub
+                        End If
+                    Next
+                Next
+            End Sub)
+        watcher.IsBackground = True
+        watcher.Start()
+    End Sub
+
     ''' <summary>A media file made by ffmpeg from its test sources; args are the output options.</summary>
     Public Function MakeMedia(ByVal name As String, ByVal seconds As Integer, ByVal args As String) As String
         Dim dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "m3media")).FullName

@@ -122,3 +122,14 @@ def old_progress(args):
         sys.stderr.flush()
     sys.stderr.buffer.write(pending)
     return child.wait()
+
+
+def unquoted(path):
+    """A Windows path M3 passed without quotes: Mono splits such arguments the POSIX way and drops
+    their backslashes, so "C:/temp\\name" arrives as "C:/tempname". The lost separator is put back
+    after the longest folder of this machine that the text begins with."""
+    path = winpath(path)
+    for end in range(len(path) - 1, 0, -1):
+        if path[end] != '/' and path[end - 1] != '/' and os.path.isdir(path[:end]):
+            return path[:end] + '/' + path[end:]
+    return path

@@ -1,0 +1,75 @@
+Public Class DemuxTests
+    Private Shared Function Convert(ByVal form As M3.M3, ByVal src As String) As String
+        RunFor(240, AddressOf form.StartProcessing)
+        Dim out As String = Path.Combine(form.TextBoxDest.Text, Path.GetFileNameWithoutExtension(src) & ".mp4")
+        Assert.Equal("320,240", Probe(out, "stream=width,height"))
+        Assert.Equal("aac", Probe(out, "stream=codec_name", "a:0"))
+        Return out
+    End Function
+
+    Private Shared Function Queue(ByVal src As String) As M3.M3
+        Dim form As M3.M3 = NewForm()
+        SelectProfile(form, "Phone QVGA 320x240")
+        AddFiles(form, src)
+        SetShared("n", 0)
+        Return form
+    End Function
+
+    <Fact>
+    Public Sub MpegIsIndexedWithItsAudio()
+        ' MP2 audio is demuxed as .mpa; an MPEG with AC3 audio is relabelled .vob and demuxed as .ac3.
+        For Each media As String() In {New String() {"mp2.mpg", "-c:a mp2"}, New String() {"ac3.mpg", "-c:a ac3 -f vob"}}
+            Dim src As String = MakeMedia(media(0), 8, "-c:v mpeg2video -b:v 2M -ar 48000 " & media(1))
+            Dim form As M3.M3 = Queue(src)
+            Convert(form, src)
+            Assert.Contains("dgindex.exe", File.ReadAllText(CStr(GetShared("Userdir")) & "lastrun.log"))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub MkvTrackChoiceIsDemuxed()
+        Dim src As String = MakeMedia("tracks.mkv", 8, "-f lavfi -i sine=frequency=880:duration=8 -i """ & SubtitleFile() & """ -map 0:v -map 1:a -map 2:a -map 3:s -c:v libx264 -c:a:0 aac -c:a:1 libvorbis -metadata:s:a:0 title=First -metadata:s:a:1 title=Second -c:s srt")
+        Dim form As M3.M3 = Queue(src)
+        AnswerDialog(Of M3.DialogDemux)(Sub(d)
+                                            d.ComboBox2.SelectedIndex = 1
+                                            d.OK_Button.PerformClick()
+                                        End Sub)
+        RunFor(60, AddressOf form.GetMKVTracks)
+        Dim list As M3.M3.DemuxStreamList = form.theDemuxList
+        Assert.Equal({1, 2, 3, 4}, {list.Video(0).stream, list.Audio(0).stream, list.Audio(1).stream, list.Subtitle(0).stream})
+        Assert.Equal({"First", "Second"}, {list.Audio(0).name, list.Audio(1).name})
+        Dim f As M3.M3.File = CType(GetShared("Files"), M3.M3.File())(0)
+        Assert.Equal({1, 3, 4}, {f.iDemuxVidTrack, f.iDemuxAudTrack, f.iDemuxSubTrack})
+        Convert(form, src)
+        ' The second audio track (Vorbis) was extracted, and the subtitle reached the script.
+        Assert.EndsWith(".ogg.wav", f.strDemuxAudTrack)
+        Assert.EndsWith(".srt", f.strSubs)
+    End Sub
+
+    <Fact>
+    Public Sub OgmTracksAreDemuxed()
+        Dim src As String = MakeMedia("theora.ogm", 8, "-c:v libtheora -q:v 6 -c:a libvorbis -metadata:s:a:0 language=eng -f ogg")
+        Dim form As M3.M3 = Queue(src)
+        AnswerDialog(Of M3.DialogDemux)(Sub(d) d.OK_Button.PerformClick())
+        RunFor(60, AddressOf form.GetOGMTracks)
+        Convert(form, src)
+    End Sub
+
+    <Fact>
+    Public Sub RecordingConvertsWithAndWithoutCuttingCommercials()
+        Dim src As String = MakeMedia("show.dvr-ms", 8, "-c:v mpeg2video -b:v 2M -c:a mp2 -ar 48000 -f mpegts")
+        For Each cut As Boolean In {False, True}
+            Dim form As M3.M3 = Queue(src)
+            form.checkDVRMStb()
+            form.CheckDVRMStool.Checked = cut
+            Convert(form, src)
+            Assert.Equal(cut, File.ReadAllText(CStr(GetShared("Userdir")) & "lastrun.log").Contains("DVRMStoMPEG.exe"))
+        Next
+    End Sub
+
+    Private Shared Function SubtitleFile() As String
+        Dim srt As String = Path.Combine(Path.GetTempPath(), "m3media", "subs.srt")
+        File.WriteAllText(srt, "1" & vbLf & "00:00:00,500 --> 00:00:05,000" & vbLf & "Hello Phone" & vbLf & vbLf)
+        Return srt
+    End Function
+End Class
