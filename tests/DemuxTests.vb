@@ -30,10 +30,10 @@ Public Class DemuxTests
     Public Sub MkvTrackChoiceIsDemuxed()
         Dim src As String = MakeMedia("tracks.mkv", 8, "-f lavfi -i sine=frequency=880:duration=8 -i """ & SubtitleFile() & """ -map 0:v -map 1:a -map 2:a -map 3:s -c:v libx264 -c:a:0 aac -c:a:1 libvorbis -metadata:s:a:0 title=First -metadata:s:a:1 title=Second -c:s srt")
         Dim form As M3.M3 = Queue(src)
-        AnswerDialog(Of M3.DialogDemux)(Sub(d)
-                                            d.ComboBox2.SelectedIndex = 1
-                                            d.OK_Button.PerformClick()
-                                        End Sub)
+        AnswerDialog(Of M3.DialogDemux)(Sub(d) OnUI(d, Sub()
+                                                            d.ComboBox2.SelectedIndex = 1
+                                                            d.OK_Button.PerformClick()
+                                                        End Sub))
         RunFor(60, AddressOf form.GetMKVTracks)
         Dim list As M3.M3.DemuxStreamList = form.theDemuxList
         Assert.Equal({1, 2, 3, 4}, {list.Video(0).stream, list.Audio(0).stream, list.Audio(1).stream, list.Subtitle(0).stream})
@@ -50,7 +50,7 @@ Public Class DemuxTests
     Public Sub OgmTracksAreDemuxed()
         Dim src As String = MakeMedia("theora.ogm", 8, "-c:v libtheora -q:v 6 -c:a libvorbis -metadata:s:a:0 language=eng -f ogg")
         Dim form As M3.M3 = Queue(src)
-        AnswerDialog(Of M3.DialogDemux)(Sub(d) d.OK_Button.PerformClick())
+        AnswerDialog(Of M3.DialogDemux)(Sub(d) OnUI(d, Sub() d.OK_Button.PerformClick()))
         RunFor(60, AddressOf form.GetOGMTracks)
         Convert(form, src)
     End Sub

@@ -66,8 +66,8 @@ Public Module Host
     End Sub
 
     ''' <summary>
-    ''' Answers the next dialog of type T the program shows, on the dialog's own thread, as a user
-    ''' would (the answer picks and presses OK).
+    ''' Waits on its own thread for the next dialog of type T the program shows and hands it to
+    ''' answer, which acts as a user would (through OnUI) and checks what it sees.
     ''' </summary>
     Public Sub AnswerDialog(Of T As Form)(ByVal answer As Action(Of T))
         Dim watcher As New Threading.Thread(
@@ -78,7 +78,7 @@ Public Module Host
                         Dim dlg As T = TryCast(Application.OpenForms(i), T)
                         If dlg IsNot Nothing AndAlso dlg.Visible Then
                             Threading.Thread.Sleep(300)
-                            dlg.Invoke(answer, dlg)
+                            answer(dlg)
                             Exit Sub
                         End If
                     Next
@@ -86,6 +86,16 @@ Public Module Host
             End Sub)
         watcher.IsBackground = True
         watcher.Start()
+    End Sub
+
+    ''' <summary>Runs a step on the thread of the dialog's window, as its clicks run.</summary>
+    Public Sub OnUI(ByVal dlg As Form, ByVal work As Action)
+        dlg.Invoke(work)
+    End Sub
+
+    ''' <summary>Calls one of M3's event handlers, as a click on a control of the main form does.</summary>
+    Public Sub Click(ByVal form As M3.M3, ByVal handler As String)
+        GetType(M3.M3).GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {form, EventArgs.Empty})
     End Sub
 
     ''' <summary>A media file made by ffmpeg from its test sources; args are the output options.</summary>

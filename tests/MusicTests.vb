@@ -12,7 +12,7 @@ Public Class MusicTests
         form.ListBoxFiles.SelectedIndex = 0
         Assert.Equal("Art", form.TextMusicArtist.Text)
         form.TextMusicAlbum.Text = "Edited"
-        GetType(M3.M3).GetMethod("TextMusicAlbum_Leave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {form, EventArgs.Empty})
+        Click(form, "TextMusicAlbum_Leave")
         form.ListBoxFiles.SelectedIndex = -1
         RunFor(120, AddressOf form.StartProcessing)
         Dim out As String = Path.Combine(form.TextBoxDest.Text, "Art - 3 - Tit.m4a")

@@ -84,7 +84,7 @@ Namespace AxWMPLib
 
         Private Shared Function Duration(ByVal strFile As String) As Double
             If strFile.ToLower.EndsWith(".avs") AndAlso IO.File.Exists(strFile) Then
-                Dim m As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(IO.File.ReadAllText(strFile), "Source\(""([^""]+)""")
+                Dim m As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(IO.File.ReadAllText(strFile), "(?:Source|QTInput)\(""([^""]+)""")
                 If m.Success Then strFile = m.Groups(1).Value
             End If
             Dim psi As New Diagnostics.ProcessStartInfo("ffprobe", "-v error -show_entries format=duration -of csv=p=0 """ & strFile.Replace("\", "/") & """")
