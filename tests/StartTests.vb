@@ -1,16 +1,13 @@
 Public Class StartTests
     ''' <summary>
-    ''' Runs M3.exe as the start script does, on a user folder where the Nero encoder is installed
-    ''' and the preferences are of this version, and waits for the main window's title, which
-    ''' M3_Shown sets after the profiles, preferences and dependency checks.
+    ''' A user folder where the Nero encoder is installed and the preferences are as a first start
+    ''' leaves them, so a start raises no prompt of its own.
     ''' </summary>
-    <Fact>
-    Public Sub MainWindowOpensWithoutPrompts()
+    Private Shared Function PreparedHome() As String
         Dim home As String = Path.Combine(Path.GetTempPath(), "m3home-" & Guid.NewGuid.ToString("N"))
         Dim userdir As String = Path.Combine(home, ".config", "M3")
         Directory.CreateDirectory(Path.Combine(userdir, "Nero"))
         File.Copy(Path.Combine(Environment.GetEnvironmentVariable("M3_STUBS"), "nero", "neroAacEnc.exe"), Path.Combine(userdir, "Nero", "neroAacEnc.exe"))
-        ' Preferences as a first start leaves them.
         SetShared("Userdir", userdir & "\")
         Dim prefs As New M3.M3.Preferences
         prefs.strOutPath = Path.Combine(home, "out")
@@ -22,37 +19,67 @@ Public Class StartTests
         prefs.iMusicNormalDb = 95
         prefs.i2PassMax = 115
         prefs.SavePrefs()
+        Return home
+    End Function
 
+    ''' <summary>Runs M3.exe as the start script does, in the given home folder.</summary>
+    Private Shared Function StartM3(ByVal home As String, ByVal proxy As String) As Diagnostics.Process
         Dim psi As New Diagnostics.ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "M3.exe") & """")
         psi.UseShellExecute = False
         psi.EnvironmentVariables("HOME") = home
+        psi.EnvironmentVariables("http_proxy") = proxy
         psi.EnvironmentVariables.Remove("XDG_CONFIG_HOME")
-        Using m3 As Diagnostics.Process = Diagnostics.Process.Start(psi)
+        Return Diagnostics.Process.Start(psi)
+    End Function
+
+    ''' <summary>Waits until a visible top-level window's name contains the text.</summary>
+    Private Shared Function WaitForWindow(ByVal text As String, ByVal m3 As Diagnostics.Process) As String
+        For i As Integer = 1 To 120
+            Threading.Thread.Sleep(500)
+            If XWindows().Contains(text) OrElse m3.HasExited Then Exit For
+        Next
+        Threading.Thread.Sleep(1000)
+        Return XWindows().Trim()
+    End Function
+
+    <Fact>
+    Public Sub MainWindowOpensWithoutPrompts()
+        Dim home As String = PreparedHome()
+        Using m3 As Diagnostics.Process = StartM3(home, "")
             Try
-                Dim windows As String = ""
-                For i As Integer = 1 To 120
-                    Threading.Thread.Sleep(500)
-                    windows = XWindows()
-                    If windows.Contains("v0.898") OrElse m3.HasExited Then Exit For
-                Next
-                Threading.Thread.Sleep(2000)
-                Assert.Equal("M³ - Movies & Music for your Mobile - v0.898", XWindows().Trim())
-                Assert.True(File.Exists(Path.Combine(userdir, "RunVobSub.exe")))
+                Assert.Equal("M³ - Movies & Music for your Mobile - v0.898", WaitForWindow("v0.898", m3))
+                Assert.True(File.Exists(Path.Combine(home, ".config", "M3", "RunVobSub.exe")))
             Finally
                 If Not m3.HasExited Then m3.Kill()
             End Try
         End Using
     End Sub
 
+    ''' <summary>
+    ''' With the update server stand-in offering 899, the start asks; Yes, then No to the automatic
+    ''' download, opens the installer's address in the browser and closes M3.
+    ''' </summary>
+    <Fact>
+    Public Sub NewerVersionIsOfferedAndOpenedInTheBrowser()
+        Dim home As String = PreparedHome()
+        Using server As Diagnostics.Process = Diagnostics.Process.Start("python3", """" & Path.Combine(Environment.GetEnvironmentVariable("M3_STUBS"), "update", "server") & """ 899 8932"),
+              m3 As Diagnostics.Process = StartM3(home, "http://127.0.0.1:8932")
+            Try
+                Assert.Contains("M³ Updater", WaitForWindow("Updater", m3))
+                Run("xdotool", "key Return")
+                Threading.Thread.Sleep(2000)
+                Run("xdotool", "key Tab Return")
+                Assert.True(m3.WaitForExit(20000), "M3 closes for the update")
+                Assert.Equal("http://updates.example/w900i/m3-setup.exe", File.ReadAllText(Path.Combine(home, "m3-browser.log")).Trim())
+            Finally
+                If Not m3.HasExited Then m3.Kill()
+                server.Kill()
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>The names of the visible top-level windows, one a line.</summary>
     Private Shared Function XWindows() As String
-        Dim psi As New Diagnostics.ProcessStartInfo("sh", "-c ""for w in $(xdotool search --onlyvisible --maxdepth 1 --name .); do xdotool getwindowname $w; done""")
-        psi.UseShellExecute = False
-        psi.RedirectStandardOutput = True
-        Using p As Diagnostics.Process = Diagnostics.Process.Start(psi)
-            Dim s As String = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return s
-        End Using
+        Return Run("sh", "-c ""for w in $(xdotool search --onlyvisible --maxdepth 1 --name .); do xdotool getwindowname $w; done""")
     End Function
 End Class

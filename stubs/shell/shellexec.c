@@ -1,10 +1,12 @@
 /* Stand-in for the Windows shell's "open" (ShellExecute) of a URL or a folder, preloaded into Mono
  * by m3-env. Mono 6.8's Process.Start(url) finds xdg-open on PATH but then gives up without
  * running it; it only runs a program found on PATH under the URL's own name, and it "runs" a
- * folder as a program. So a URL asked for in stubs/bin is made to appear there, and the run of
- * such a URL or of a folder becomes a run of xdg-open, the browser stand-in, with it. */
+ * folder or a document (a file that is not executable, such as a download) as a program. So a URL
+ * asked for in stubs/bin is made to appear there, and the run of such a URL, folder or document
+ * becomes a run of xdg-open, the shell's and browser's stand-in, with it. */
 #define _GNU_SOURCE
 #include <dlfcn.h>
+#include <errno.h>
 #include <stdlib.h>
 #include <string.h>
 #include <sys/stat.h>
@@ -18,10 +20,19 @@ static int is_url(const char *path)
 	return n && strncmp(path, dir, n) == 0 && path[n] == '/' && strstr(path + n + 1, ":/");
 }
 
+/* Mono asks whether a document may be run before it runs it; the answer is yes, so the shell
+ * stand-in gets it. Only Mono is answered so. */
+static int is_document(const char *path, int mode)
+{
+	struct stat st;
+	return (mode & X_OK) && strcmp(program_invocation_short_name, "mono") == 0 &&
+	       stat(path, &st) == 0 && S_ISREG(st.st_mode) && !(st.st_mode & 0111);
+}
+
 int access(const char *path, int mode)
 {
 	int (*real)(const char *, int) = (int (*)(const char *, int))dlsym(RTLD_NEXT, "access");
-	return is_url(path) ? 0 : real(path, mode);
+	return is_url(path) || is_document(path, mode) ? 0 : real(path, mode);
 }
 
 int stat(const char *path, struct stat *st)
@@ -40,7 +51,7 @@ int execve(const char *path, char *const argv[], char *const envp[])
 		(int (*)(const char *, char *const[], char *const[]))dlsym(RTLD_NEXT, "execve");
 	struct stat st;
 	int url = is_url(path);
-	if (url || (stat(path, &st) == 0 && S_ISDIR(st.st_mode))) {
+	if (url || (stat(path, &st) == 0 && (S_ISDIR(st.st_mode) || !(st.st_mode & 0111)))) {
 		static char opener[4096];
 		const char *dir = getenv("M3_SHELL_DIR");
 		strcat(strcpy(opener, dir ? dir : "/usr/bin"), "/xdg-open");
