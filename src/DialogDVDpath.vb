@@ -40,7 +40,7 @@ Public Class DialogDVDpath
             ' Nothing and the error message below is shown.
             Try
                 path = New IO.DirectoryInfo(filedir)
-                dvdfiles = path.GetFiles("VTS_*.ifo")
+                dvdfiles = path.GetFiles("VTS_*.IFO")
             Catch ex As Exception
             End Try
 

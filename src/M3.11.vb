@@ -190,9 +190,9 @@ Partial Public Class M3
 
                     ' An output part at or above 1073741800 bytes counts as finished, and the next
                     ' VTS_01_ part is tracked. Below that, part N is measured against the size of
-                    ' source vobs(N).
+                    ' source vobs(N - 1).
                     If fileinftemp.Length < 1073741800 Then
-                        percent = (fileinftemp.Length / Vobsizecounter(Partnumber)) * 100
+                        percent = (fileinftemp.Length / Vobsizecounter(Partnumber - 1)) * 100
                         roughpercent = percent
                         If percent < 100 Then
                             LabelPercent.Text = roughpercent & "%"

@@ -184,7 +184,70 @@ Partial Public Class M3
         End If
     End Sub
 
+    ''' <summary>
+    ''' Copies the title's VOBs into temp\dvd (vstrip), indexes them as VTS_01.d2v and demuxes the
+    ''' chosen audio stream there (dgindex), and makes the VobSub pair DVDsubs.idx/.sub of the chosen
+    ''' subtitles (RunVobSub); WriteAVS's DVD branch reads what this leaves.
+    ''' </summary>
     Sub ProcessDVD()
+        Dim strDVDtemp As String = Files(n).Prefs.strTempPath & "\dvd"
+        If Directory.Exists(strDVDtemp) Then Directory.Delete(strDVDtemp, True)
+        Directory.CreateDirectory(strDVDtemp)
+        ChDir(Homedir)
+        Files(n).iSourceLength = Files(n).DVD.Length
+
+        ProgressFile.Increment(1)
+        LabelCurProc.Text = "Copying DVD title..."
+        sProc = "vstrip"
+        Dim strParam As String = ""
+        For Each strVob As String In Files(n).DVD.vobs
+            strParam = strParam & " """ & Files(n).DVD.StrDVDPath & "\" & strVob & """"
+        Next
+        strParam = strParam & " -o""" & strDVDtemp & "\VTS_01_1.vob"""
+        DebugCommand("bin\vstrip.exe" & strParam)
+        ProcessRunner("bin\vstrip.exe", strParam)
+
+        ProgressFile.Increment(1)
+        LabelCurProc.Text = "Indexing DVD title and extracting audio..."
+        sProc = "dgindex"
+        Dim strParts As String = ""
+        For Each fiPart As FileInfo In New DirectoryInfo(strDVDtemp).GetFiles("VTS_01_*.vob")
+            strParts = strParts & "," & fiPart.FullName
+        Next
+        strParam = " -IA=2 -FO=0 -TN=" & Files(n).DVD.strAudioStream & " -OM=1 -AIF=[" & Mid(strParts, 2) & "]" _
+            & " -OF[" & strDVDtemp & "\VTS_01] -hide -exit"
+        DebugCommand("bin\dgindex.exe" & strParam)
+        ProcessRunner("bin\dgindex.exe", strParam)
+        ' dgindex names the audio after its stream and delay, e.g. "VTS_01 T80 2_0ch 192Kbps DELAY -40ms.ac3".
+        Dim fiAudio() As FileInfo = New DirectoryInfo(strDVDtemp).GetFiles("*." & Files(n).DVD.strAudioCodec)
+        If fiAudio.Length > 0 Then
+            Files(n).DVD.strAudioFileName = fiAudio(0).FullName
+            Dim mDelay As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(fiAudio(0).Name, "DELAY (-?\d+)ms")
+            If mDelay.Success Then Files(n).DVD.iAudioDelay = CInt(mDelay.Groups(1).Value)
+            ' Surround AC3 is decoded to a two-channel WAV.
+            If Files(n).DVD.strAudioCodec = "ac3" AndAlso Files(n).DVD.iAudioChans > 2 Then
+                sProc = "ffmpeg"
+                strParam = " -i """ & fiAudio(0).FullName & """ -ac 2 """ & strDVDtemp & "\2chac3.wav"""
+                DebugCommand("bin\ffmpeg.exe" & strParam)
+                ProcessRunner("bin\ffmpeg.exe", strParam)
+                Files(n).DVD.bAC3wav = IO.File.Exists(strDVDtemp & "\2chac3.wav")
+            End If
+        Else
+            oDebug.WriteLine("dgindex extracted no DVD audio")
+        End If
+
+        If Files(n).DVD.bUseSubs Then
+            ProgressFile.Increment(1)
+            LabelCurProc.Text = "Extracting DVD subtitles..."
+            sProc = "RunVobSub"
+            ' VobSub's Configure reads the IFO, the output name, the program chain, the angle and the
+            ' subtitle stream from a file.
+            IO.File.WriteAllLines(strDVDtemp & "\vobsub.txt", New String() {Files(n).DVD.StrDVDPath & "\VTS_" & Files(n).DVD.strVTS & "_0.IFO", _
+                strDVDtemp & "\DVDsubs", CStr(Files(n).DVD.PGC), "0", Files(n).DVD.strSubStream, "CLOSE"})
+            strParam = " """ & Homedir & "\Plugins\VSfilter.dll"",Configure """ & strDVDtemp & "\vobsub.txt"""
+            DebugCommand(Userdir & "\RunVobSub.exe" & strParam)
+            ProcessRunner(Userdir & "\RunVobSub.exe", strParam)
+        End If
     End Sub
 
     Sub ProcessCD()

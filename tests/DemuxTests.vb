@@ -60,7 +60,6 @@ Public Class DemuxTests
         Dim src As String = MakeMedia("show.dvr-ms", 8, "-c:v mpeg2video -b:v 2M -c:a mp2 -ar 48000 -f mpegts")
         For Each cut As Boolean In {False, True}
             Dim form As M3.M3 = Queue(src)
-            form.checkDVRMStb()
             form.CheckDVRMStool.Checked = cut
             Convert(form, src)
             Assert.Equal(cut, File.ReadAllText(CStr(GetShared("Userdir")) & "lastrun.log").Contains("DVRMStoMPEG.exe"))

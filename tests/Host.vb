@@ -36,6 +36,10 @@ Public Module Host
         form.PopulateProfiles()
         form.InitialisePrefs()
         SetShared("bPrefsInit", True)
+        form.CheckNero()
+        form.CheckQT()
+        form.checkDVRMStb()
+        form.CheckVobRun()
         form.TextBoxDest.Text = Directory.CreateDirectory(Path.Combine(dir, "out")).FullName
         form.TextBoxTemp.Text = Directory.CreateDirectory(Path.Combine(dir, "temp")).FullName
         form.CheckBoxDest.Checked = False
@@ -77,9 +81,12 @@ Public Module Host
                     For i As Integer = Application.OpenForms.Count - 1 To 0 Step -1
                         Dim dlg As T = TryCast(Application.OpenForms(i), T)
                         If dlg IsNot Nothing AndAlso dlg.Visible Then
+                            ' A dialog that closes itself at once is not the one to answer.
                             Threading.Thread.Sleep(300)
-                            answer(dlg)
-                            Exit Sub
+                            If dlg.Visible AndAlso Not dlg.IsDisposed Then
+                                answer(dlg)
+                                Exit Sub
+                            End If
                         End If
                     Next
                 Next
@@ -113,6 +120,27 @@ Public Module Host
         Dim target As String = Path.Combine(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "m3media")).FullName, name)
         If Not File.Exists(target) Then Run("ffmpeg", "-v error -y -f lavfi -i sine=frequency=440:duration=3 -ac 2 " & args & " """ & target & """")
         Return target
+    End Function
+
+    ''' <summary>
+    ''' The DVD drive stand-in: a disc folder made with ffmpeg, spumux and dvdauthor, holding two
+    ''' titles (title sets): 6 s of 16:9 video with AC3 audio in English (440 Hz) and French
+    ''' (880 Hz) and an English subtitle, and 4 s of 4:3 video with MPEG audio in German.
+    ''' </summary>
+    Public Function MakeDisc() As String
+        Dim dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "m3media", "dvd")).FullName
+        If Not File.Exists(Path.Combine(dir, "DISC", "VIDEO_TS", "VIDEO_TS.IFO")) Then
+            File.WriteAllText(Path.Combine(dir, "subs.xml"), "<subpictures><stream><spu start=""00:00:01.00"" end=""00:00:04.00"" image=""sub.png""/></stream></subpictures>")
+            File.WriteAllText(Path.Combine(dir, "dvd.xml"), "<dvdauthor dest=""DISC/""><vmgm />" &
+                "<titleset><titles><video format=""pal"" aspect=""16:9""/><audio lang=""en""/><audio lang=""fr""/><subpicture lang=""en""/><pgc><vob file=""t1s.mpg""/></pgc></titles></titleset>" &
+                "<titleset><titles><video format=""pal"" aspect=""4:3""/><audio lang=""de""/><pgc><vob file=""t2.mpg""/></pgc></titles></titleset></dvdauthor>")
+            Run("sh", "-c ""cd '" & dir & "' && " &
+                "ffmpeg -v error -y -f lavfi -i testsrc=size=720x576:rate=25:duration=6 -f lavfi -i sine=frequency=440:duration=6 -f lavfi -i sine=frequency=880:duration=6 -map 0:v -map 1:a -map 2:a -c:v mpeg2video -b:v 3M -aspect 16:9 -c:a ac3 -ac 2 -ar 48000 -b:a 192k -f dvd t1.mpg && " &
+                "ffmpeg -v error -y -f lavfi -i testsrc2=size=720x576:rate=25:duration=4 -f lavfi -i sine=frequency=660:duration=4 -c:v mpeg2video -b:v 3M -aspect 4:3 -c:a mp2 -ar 48000 -f dvd t2.mpg && " &
+                "ffmpeg -v error -y -f lavfi -i color=c=black@0.0:size=720x576,format=rgba -vf drawbox=x=200:y=480:w=320:h=40:color=white:t=fill -frames:v 1 sub.png && " &
+                "spumux subs.xml < t1.mpg > t1s.mpg 2>/dev/null && VIDEO_FORMAT=PAL dvdauthor -x dvd.xml >/dev/null 2>&1""")
+        End If
+        Return Path.Combine(dir, "DISC", "VIDEO_TS")
     End Function
 
     Public Function Run(ByVal exe As String, ByVal args As String) As String

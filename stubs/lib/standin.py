@@ -126,10 +126,13 @@ def old_progress(args):
 
 def unquoted(path):
     """A Windows path M3 passed without quotes: Mono splits such arguments the POSIX way and drops
-    their backslashes, so "C:/temp\\name" arrives as "C:/tempname". The lost separator is put back
-    after the longest folder of this machine that the text begins with."""
-    path = winpath(path)
-    for end in range(len(path) - 1, 0, -1):
-        if path[end] != '/' and path[end - 1] != '/' and os.path.isdir(path[:end]):
-            return path[:end] + '/' + path[end:]
-    return path
+    their backslashes, so "C:/temp\\dvd\\name" arrives as "C:/tempdvdname". Each lost separator is
+    put back after the longest folder of this machine that the text goes on to."""
+    path, done = winpath(path), 0
+    while True:
+        for end in range(len(path) - 1, done, -1):
+            if path[end] != '/' and path[end - 1] != '/' and os.path.isdir(path[:end]):
+                path, done = path[:end] + '/' + path[end:], end + 1
+                break
+        else:
+            return path
