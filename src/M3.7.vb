@@ -194,7 +194,6 @@ Partial Public Class M3
         If Directory.Exists(strDVDtemp) Then Directory.Delete(strDVDtemp, True)
         Directory.CreateDirectory(strDVDtemp)
         ChDir(Homedir)
-        Files(n).iSourceLength = Files(n).DVD.Length
 
         ProgressFile.Increment(1)
         LabelCurProc.Text = "Copying DVD title..."
