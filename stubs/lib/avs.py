@@ -150,11 +150,10 @@ class Script:
         vs, aus = streams(info, 'video'), streams(info, 'audio')
         fps = rate(vs[0].get('avg_frame_rate') or vs[0].get('r_frame_rate')) if vs else 0.0
         length = float(info.get('format', {}).get('duration') or 0)
-        audio_only = func in ('wavsource', 'nicac3source', 'nicmpasource')
-        clip = Clip('[%d:v:0]' % i if vs and not audio_only else None,
-                    '[%d:a:0]' % i if aus and named.get('audio', True) is not False else None, fps, length)
-        if func == 'mpeg2source':
-            clip.a = None  # Mpeg2Source gives the video only; the audio is demuxed beside it
+        with_video = vs and func not in ('wavsource', 'nicac3source', 'nicmpasource')
+        # Mpeg2Source gives the video only; the audio is demuxed beside it.
+        with_audio = aus and func != 'mpeg2source' and named.get('audio', True) is not False
+        clip = Clip('[%d:v:0]' % i if with_video else None, '[%d:a:0]' % i if with_audio else None, fps, length)
         if func in ('nicac3source', 'nicmpasource') and pos[1:]:
             clip = self.chain(clip, 'a', 'aformat=channel_layouts=%s' % ('stereo' if pos[1] == 2 else 'mono'))
         if clip.v and 'fps' in named:
