@@ -75,8 +75,9 @@ Public Class DialogDVD
             If bPAL Then title.fFps = 25 Else title.fFps = 29.97
             If ((ifo(&H200) >> 2) And 3) = 3 Then title.fASpect = 16 / 9 Else title.fASpect = 4 / 3
             If bPAL Then title.iResY = 576 Else title.iResY = 480
-            title.iResX = Choose(((ifo(&H201) >> 3) And 7) + 1, 720, 704, 352, 352)
-            If ((ifo(&H201) >> 3) And 7) = 3 Then title.iResY = title.iResY \ 2
+            Dim iResolution As Integer = (ifo(&H201) >> 3) And 7
+            title.iResX = Choose(iResolution + 1, 720, 704, 352, 352)
+            If iResolution = 3 Then title.iResY = title.iResY \ 2
             title.iAudSamplerate = 48000
             ' Audio streams the program chain uses (bit 15 set), with the title set's attributes.
             Dim audio As New List(Of String())

@@ -68,14 +68,22 @@ def run(args, **kwargs):
     return subprocess.call(args, preexec_fn=_die_with_parent, **kwargs)
 
 
+FFMPEG = ['ffmpeg', '-hide_banner', '-nostdin', '-y']
+
+
 def ffmpeg(args, **kwargs):
-    return run(['ffmpeg', '-hide_banner', '-nostdin', '-y'] + args, **kwargs)
+    return run(FFMPEG + args, **kwargs)
 
 
 def main(name):
     """Names the stand-in's process after the tool it stands for."""
     name_process(name)
     sys.stdout.flush()
+
+
+def mkv_identify(path):
+    """A Matroska file's tracks and chapters, as Debian's mkvmerge identifies them."""
+    return json.loads(subprocess.run(['mkvmerge', '-J', path], stdout=subprocess.PIPE).stdout or b'{}')
 
 
 def track_ids(path):
@@ -105,7 +113,7 @@ def mp4_add(out, src, src_args=(), ids=None):
 def old_progress(args):
     """Runs ffmpeg and passes its messages on with the progress time in seconds
     ("time=130.03"), as the old ffmpeg printed it."""
-    child = subprocess.Popen(['ffmpeg', '-hide_banner', '-nostdin', '-y'] + args, stderr=subprocess.PIPE,
+    child = subprocess.Popen(FFMPEG + args, stderr=subprocess.PIPE,
                              preexec_fn=_die_with_parent)
     pending = b''
     while True:
