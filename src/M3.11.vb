@@ -52,7 +52,7 @@ Partial Public Class M3
                 FileCopy(Userdir & "\ffmpeg.log", Userdir & "\ffmpeg1.log")
                 Kill(Userdir & "\ffmpeg.log")
             End If
-            oFfmpeg = System.IO.File.AppendText(Userdir & "\ffmpeg.log")
+            oFfmpeg = TextWriter.Synchronized(System.IO.File.AppendText(Userdir & "\ffmpeg.log"))
             oFfmpeg.WriteLine(Files(n).strSourceFile)
         End If
 

@@ -42,8 +42,9 @@ Partial Public Class M3
                     myProcessStartInfo.Arguments = " -i """ + InputFile + """ """ + Prefs.strTempPath + "\null.wav"""
                     myProcess.StartInfo = myProcessStartInfo
                     ' The writer is opened before the process starts and closed only after both
-                    ' reads are cancelled.
-                    oFfmpeg = System.IO.File.AppendText(Prefs.strTempPath + "\mediainfo.txt")
+                    ' reads are cancelled. Both reads write to it from their own threads, so it is
+                    ' synchronized.
+                    oFfmpeg = TextWriter.Synchronized(System.IO.File.AppendText(Prefs.strTempPath + "\mediainfo.txt"))
                     myProcess.Start()
                     myProcess.BeginErrorReadLine()
                     myProcess.BeginOutputReadLine()
@@ -377,7 +378,7 @@ Partial Public Class M3
             myProcessStartInfo.CreateNoWindow = True
             myProcessStartInfo.Arguments = " -i """ + Prefs.strTempPath + "\temp.avs"" """ + Prefs.strTempPath + "\null.wav"""
             MyProcess.StartInfo = myProcessStartInfo
-            oFfmpeg = System.IO.File.AppendText(Prefs.strTempPath + "\mediainfo.txt")
+            oFfmpeg = TextWriter.Synchronized(System.IO.File.AppendText(Prefs.strTempPath + "\mediainfo.txt"))
             MyProcess.Start()
             MyProcess.BeginErrorReadLine()
             MyProcess.BeginOutputReadLine()

@@ -3,12 +3,12 @@ Public Class ConvertRulesTests
         AddFiles(form, src)
         SetShared("n", 0)
         Dim f As M3.M3.File = CType(GetShared("Files"), M3.M3.File())(0)
-        f.MediaInfo()
+        RunFor(60, AddressOf f.MediaInfo)
         Return f
     End Function
 
     Private Shared Function Script(ByVal f As M3.M3.File) As String()
-        f.WriteAVS(False)
+        RunFor(60, Sub() f.WriteAVS(False))
         Return File.ReadAllLines(Path.Combine(f.Prefs.strTempPath, "temp.avs"))
     End Function
 

@@ -67,7 +67,7 @@ Public Class DemuxTests
     End Sub
 
     Private Shared Function SubtitleFile() As String
-        Dim srt As String = Path.Combine(Path.GetTempPath(), "m3media", "subs.srt")
+        Dim srt As String = Path.Combine(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "m3media")).FullName, "subs.srt")
         File.WriteAllText(srt, "1" & vbLf & "00:00:00,500 --> 00:00:05,000" & vbLf & "Hello Phone" & vbLf & vbLf)
         Return srt
     End Function

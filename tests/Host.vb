@@ -31,19 +31,21 @@ Public Module Host
         SetShared("bPrefsInit", False)
         SetShared("Files", Nothing)
         Dim form As New M3.M3
-        form.createUserDirs()
-        form.InitialiseUI()
-        form.PopulateProfiles()
-        form.InitialisePrefs()
-        SetShared("bPrefsInit", True)
-        form.CheckNero()
-        form.CheckQT()
-        form.checkDVRMStb()
-        form.CheckVobRun()
-        form.TextBoxDest.Text = Directory.CreateDirectory(Path.Combine(dir, "out")).FullName
-        form.TextBoxTemp.Text = Directory.CreateDirectory(Path.Combine(dir, "temp")).FullName
-        form.CheckBoxDest.Checked = False
-        form.UpdatePrefs()
+        RunFor(60, Sub()
+                       form.createUserDirs()
+                       form.InitialiseUI()
+                       form.PopulateProfiles()
+                       form.InitialisePrefs()
+                       SetShared("bPrefsInit", True)
+                       form.CheckNero()
+                       form.CheckQT()
+                       form.checkDVRMStb()
+                       form.CheckVobRun()
+                       form.TextBoxDest.Text = Directory.CreateDirectory(Path.Combine(dir, "out")).FullName
+                       form.TextBoxTemp.Text = Directory.CreateDirectory(Path.Combine(dir, "temp")).FullName
+                       form.CheckBoxDest.Checked = False
+                       form.UpdatePrefs()
+                   End Sub)
         Return form
     End Function
 
@@ -62,11 +64,23 @@ Public Module Host
         SetShared("Files", files.ToArray())
     End Sub
 
-    ''' <summary>Runs a step of the program, failing the test if it does not end in time.</summary>
+    ''' <summary>
+    ''' Runs a step of the program, failing the test if it does not end in time (a message box left
+    ''' open stays on a background thread) or if it throws.
+    ''' </summary>
     Public Sub RunFor(ByVal seconds As Integer, ByVal work As Threading.ThreadStart)
-        Dim t As New Threading.Thread(work)
+        Dim failure As Exception = Nothing
+        Dim t As New Threading.Thread(Sub()
+                                          Try
+                                              work()
+                                          Catch ex As Exception
+                                              failure = ex
+                                          End Try
+                                      End Sub)
+        t.IsBackground = True
         t.Start()
         Assert.True(t.Join(seconds * 1000), "the step did not end in time (a message box may be open)")
+        If failure IsNot Nothing Then Throw New Exception("the step failed", failure)
     End Sub
 
     ''' <summary>

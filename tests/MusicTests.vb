@@ -8,8 +8,10 @@ Public Class MusicTests
         form.CheckMusicRename.Checked = True
         form.UpdatePrefs()
         ' The Music tab shows the file's tags, and the album is edited there.
-        form.TabControl1.SelectedIndex = 1
-        form.ListBoxFiles.SelectedIndex = 0
+        RunFor(60, Sub()
+                       form.TabControl1.SelectedIndex = 1
+                       form.ListBoxFiles.SelectedIndex = 0
+                   End Sub)
         Assert.Equal("Art", form.TextMusicArtist.Text)
         form.TextMusicAlbum.Text = "Edited"
         Click(form, "TextMusicAlbum_Leave")
@@ -44,7 +46,7 @@ Public Class MusicTests
             Dim form As M3.M3 = NewForm()
             AddFiles(form, MakeTone(name, If(name.EndsWith(".mp3"), "-c:a libmp3lame ", "-c:a aac ") & Tags))
             Dim f As M3.M3.File = CType(GetShared("Files"), M3.M3.File())(0)
-            f.MusicTagInfo()
+            RunFor(60, AddressOf f.MusicTagInfo)
             Assert.Equal({"Art", "Tit", "Alb", "3"}, {f.strArtist, f.strTitle, f.strAlbum, CStr(f.iTrackNumber)})
         Next
     End Sub

@@ -3,7 +3,7 @@ Public Class PreviewTests
     Public Sub PreviewPlaysPausesSeeksAndCloses()
         Dim form As M3.M3 = NewForm()
         AddFiles(form, MakeMedia("xvid-mp3.avi", 8, "-c:v mpeg4 -vtag XVID -b:v 800k -c:a libmp3lame -b:a 128k"))
-        form.ListBoxFiles.SelectedIndex = 0
+        RunFor(60, Sub() form.ListBoxFiles.SelectedIndex = 0)
         Dim playing, paused, together, seeked As Boolean
         Dim label As String = ""
         Dim dialog As M3.DialogPreview = Nothing
