@@ -34,7 +34,8 @@ Public Class DialogDL
 
         uriUpdate = New Uri(strUrl)
         length = CInt(resFileStream.ContentLength)
-        ProgressBar1.Maximum = length
+        ' The dialog's controls change on its own thread (Mono's WinForms is not thread-safe).
+        Invoke(New MethodInvoker(Sub() ProgressBar1.Maximum = length))
 
         Dim thread As Threading.Thread = New Threading.Thread(AddressOf downloadfile)
         thread.Start()
@@ -49,20 +50,22 @@ Public Class DialogDL
             If file.Length < length Then
                 Threading.Thread.Sleep(50)
                 file = My.Computer.FileSystem.GetFileInfo(strFile)
-                ProgressBar1.Value = CInt(file.Length)
-                Dim percentage As Integer = Convert.ToInt32(ProgressBar1.Value / length * 100)
-                If Not bNeroDL Then
-                    Me.Text = "Downloading M³ Update: " & percentage & "%"
-                End If
-                If bNeroDL Then
-                    Me.Text = "Downloading Nero AAC Codec: " & percentage & "%"
-                End If
-                Me.Update()
+                Invoke(New MethodInvoker(Sub()
+                                             ProgressBar1.Value = CInt(file.Length)
+                                             Dim percentage As Integer = Convert.ToInt32(ProgressBar1.Value / length * 100)
+                                             If Not bNeroDL Then
+                                                 Me.Text = "Downloading M³ Update: " & percentage & "%"
+                                             End If
+                                             If bNeroDL Then
+                                                 Me.Text = "Downloading Nero AAC Codec: " & percentage & "%"
+                                             End If
+                                             Me.Update()
+                                         End Sub))
             End If
         Loop
 
         bDoneDL = True
-        Me.Close()
+        Invoke(New MethodInvoker(AddressOf Close))
     End Sub
 
     Public Sub downloadfile()

@@ -98,7 +98,8 @@ Public Class DialogDVD
             For s As Integer = 0 To BigEndian(ifo, &H254, 2) - 1
                 Dim control As Integer = BigEndian(ifo, p + &H1C + 4 * s, 4)
                 If (control And &H80000000) = 0 Then Continue For
-                subs.Add(New String() {CStr((control >> 24) And &H1F), System.Text.Encoding.ASCII.GetString(ifo, &H256 + 6 * s + 2, 2).Trim(Chr(0), " "c)})
+                ' The stream number is given for 4:3 (bits 24-28) and, on a 16:9 title, for wide (bits 16-20).
+                subs.Add(New String() {CStr((control >> If(title.fASpect > 1.5, 16, 24)) And &H1F), System.Text.Encoding.ASCII.GetString(ifo, &H256 + 6 * s + 2, 2).Trim(Chr(0), " "c)})
             Next
             ' The title set's VOB files, and the video bitrate they give over the playing time.
             Dim lVobBytes As Long = 0

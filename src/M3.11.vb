@@ -274,9 +274,11 @@ Partial Public Class M3
             ProgressTotal.Increment(1)
         Next
         If CheckBoxDest.Checked = True Then If ListBoxFiles.Items.Count > 0 Then Process.Start("explorer.exe", """" & PrefsAll.strOutPath & """")
-        ButtonRun.Text = "Convert Files"
-        EnableControls()
-        ClearProgressBars()
+        OnWindow(Sub()
+                     ButtonRun.Text = "Convert Files"
+                     EnableControls()
+                     ClearProgressBars()
+                 End Sub)
         oDebug.Close()
     End Sub
 
@@ -287,12 +289,10 @@ Partial Public Class M3
             ' Case-insensitive match on the process name without extension. Every matching process
             ' on the machine is killed, and failures such as an already exited process are
             ' ignored.
-            If UCase(processes(i).ProcessName) = UCase(sProcLocal) Then
-                Try
-                    processes(i).Kill()
-                Catch
-                End Try
-            End If
+            Try
+                If UCase(processes(i).ProcessName) = UCase(sProcLocal) Then processes(i).Kill()
+            Catch
+            End Try
         Next i
     End Sub
 
@@ -611,5 +611,89 @@ Partial Public Class M3
         Files(n).MediaInfo()
     End Sub
 
+    ' Mono's WinForms and libgdiplus are not thread-safe: a control changed, or a message box shown,
+    ' from the conversion thread, a tool's output threads, WatchCurProcess or the update check
+    ' corrupts the window's drawing. What these threads change is handed to the window's thread.
 
+    ''' <summary>Changes the window's controls on the window's thread.</summary>
+    Private Sub OnWindow(ByVal work As MethodInvoker)
+        If InvokeRequired Then BeginInvoke(work) Else work()
+    End Sub
+
+    ''' <summary>Visual Basic's MsgBox, shown on the main window's thread and answered to the caller.</summary>
+    Private Shared Function MsgBox(ByVal Prompt As Object, Optional ByVal Buttons As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional ByVal Title As Object = Nothing) As MsgBoxResult
+        If Application.OpenForms.Count > 0 AndAlso Application.OpenForms(0).InvokeRequired Then
+            Return CType(Application.OpenForms(0).Invoke(New Func(Of Object, MsgBoxStyle, Object, MsgBoxResult)(AddressOf Interaction.MsgBox), Prompt, Buttons, Title), MsgBoxResult)
+        End If
+        Return Interaction.MsgBox(Prompt, Buttons, Title)
+    End Function
+
+    ''' <summary>
+    ''' A label the conversion threads set: the text reaches the control on the window's thread,
+    ''' and those threads read back what they set.
+    ''' </summary>
+    Public Class SafeLabel
+        Inherits Label
+        Private strText As String
+
+        Public Overrides Property Text() As String
+            Get
+                If InvokeRequired Then Return strText
+                Return MyBase.Text
+            End Get
+            Set(ByVal value As String)
+                strText = value
+                If Not InvokeRequired Then
+                    MyBase.Text = value
+                ElseIf IsHandleCreated Then
+                    BeginInvoke(New MethodInvoker(Sub() MyBase.Text = value))
+                End If
+            End Set
+        End Property
+    End Class
+
+    ''' <summary>
+    ''' A progress bar the conversion threads set: Value and Maximum are kept here, checked as the
+    ''' control checks them, and shown on the window's thread.
+    ''' </summary>
+    Public Class SafeProgressBar
+        Inherits ProgressBar
+        Private iValue As Integer
+        Private iMaximum As Integer = 100
+
+        Public Shadows Property Value() As Integer
+            Get
+                Return iValue
+            End Get
+            Set(ByVal v As Integer)
+                If v < Minimum Or v > iMaximum Then Throw New ArgumentOutOfRangeException("Value")
+                iValue = v
+                ShowValue()
+            End Set
+        End Property
+
+        Public Shadows Property Maximum() As Integer
+            Get
+                Return iMaximum
+            End Get
+            Set(ByVal v As Integer)
+                iMaximum = v
+                If iValue > v Then iValue = v
+                ShowValue()
+            End Set
+        End Property
+
+        Public Shadows Sub Increment(ByVal v As Integer)
+            Value = Math.Min(Math.Max(iValue + v, Minimum), iMaximum)
+        End Sub
+
+        Private Sub ShowValue()
+            If Not InvokeRequired Then
+                MyBase.Maximum = iMaximum
+                MyBase.Value = Math.Min(iValue, iMaximum)
+            ElseIf IsHandleCreated Then
+                BeginInvoke(New MethodInvoker(AddressOf ShowValue))
+            End If
+        End Sub
+    End Class
 End Class

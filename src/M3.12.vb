@@ -125,6 +125,8 @@ Partial Public Class M3
             ' GetFiles returns an empty array when nothing matches, so the check below passes and
             ' DemuxList is replaced even with no tag files.
             TagList = dinf.GetFiles(Files(i).strFileName & ".*.tags.txt")
+            ' In the order Windows lists them, by name (Mono lists a folder in directory order).
+            Array.Sort(TagList, Function(x, y) String.Compare(x.Name, y.Name))
             If Not TagList Is Nothing Then
                 fswr.WriteLine("found some tag files")
                 fswr.Flush()

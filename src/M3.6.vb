@@ -236,10 +236,11 @@ Partial Public Class M3
         Try
             ' The log path is Userdir followed directly by the file name, with no backslash added.
             ' The old log is deleted and AppendText creates a new one, so each run starts a fresh
-            ' file.
+            ' file. The conversion thread and the tools' output threads all write to it, so it is
+            ' synchronized.
             If IO.File.Exists(Userdir & "lastrun.log") = True Then Kill(Userdir & "lastrun.log")
             'Delete any existing debug file and start fresh
-            oDebug = IO.File.AppendText(Userdir & "lastrun.log")
+            oDebug = TextWriter.Synchronized(IO.File.AppendText(Userdir & "lastrun.log"))
             oDebug.WriteLine("M3" & version)
             oDebug.WriteLine()
             oDebug.WriteLine("M3 is installed at:")
@@ -379,8 +380,8 @@ Partial Public Class M3
             oDebug.WriteLine()
             sAvsContents = IO.File.ReadAllText(Files(n).Prefs.strTempPath & "\temp.avs")
             Dim sarray() As String
-            sarray = Split(sAvsContents, vbCrLf)
-            ' Splitting text that ends in vbCrLf leaves an empty last element. The loop stops
+            sarray = Split(sAvsContents, Environment.NewLine)
+            ' Splitting text that ends in a line end leaves an empty last element. The loop stops
             ' before the last element.
             For q As Integer = 0 To sarray.GetLength(0) - 2
                 oDebug.WriteLine(sarray(q))

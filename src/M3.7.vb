@@ -74,7 +74,7 @@ Partial Public Class M3
                     strDLurl = versionLines(1)
                     strDLfile = Path.GetTempPath & "\m3-update.exe"
                     Dim dl As New DialogDL
-                    dl.ShowDialog()
+                    Invoke(New MethodInvoker(AddressOf dl.ShowDialog))
                     dl.Dispose()
                     objCheck.Dispose()
                     Process.Start(strDLfile)
@@ -154,7 +154,7 @@ Partial Public Class M3
     End Sub
 
     Sub SelectProcess(ByVal sFileIn As String)
-        ButtonRun.Text = "Cancel Conversion"
+        OnWindow(Sub() ButtonRun.Text = "Cancel Conversion")
         If Files(n).bIsDVD Then
             If Files(n).DVD.bUseSubs Then
                 ProgressFile.Maximum = 10
@@ -210,7 +210,10 @@ Partial Public Class M3
         LabelCurProc.Text = "Indexing DVD title and extracting audio..."
         sProc = "dgindex"
         Dim strParts As String = ""
-        For Each fiPart As FileInfo In New DirectoryInfo(strDVDtemp).GetFiles("VTS_01_*.vob")
+        ' In the order Windows lists them, by name (Mono lists a folder in directory order).
+        Dim fiParts() As FileInfo = New DirectoryInfo(strDVDtemp).GetFiles("VTS_01_*.vob")
+        Array.Sort(fiParts, Function(x, y) String.Compare(x.Name, y.Name))
+        For Each fiPart As FileInfo In fiParts
             strParts = strParts & "," & fiPart.FullName
         Next
         strParam = " -IA=2 -FO=0 -TN=" & Files(n).DVD.strAudioStream & " -OM=1 -AIF=[" & Mid(strParts, 2) & "]" _

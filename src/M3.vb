@@ -21,11 +21,11 @@ Partial Public Class M3
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
     Friend WithEvents GroupLists As System.Windows.Forms.GroupBox
     Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
-    Friend WithEvents ProgressFile As System.Windows.Forms.ProgressBar
+    Friend WithEvents ProgressFile As SafeProgressBar
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents GroupProgress As System.Windows.Forms.GroupBox
     Friend WithEvents LabelProgFile As System.Windows.Forms.Label
-    Friend WithEvents ProgressTotal As System.Windows.Forms.ProgressBar
+    Friend WithEvents ProgressTotal As SafeProgressBar
     Friend WithEvents LabelProgTotal As System.Windows.Forms.Label
     Friend WithEvents LabelCurFile As System.Windows.Forms.Label
     Friend WithEvents LabelCurProc As System.Windows.Forms.Label
@@ -37,7 +37,7 @@ Partial Public Class M3
     Friend WithEvents ButtonCredits As System.Windows.Forms.Button
     Friend WithEvents GroupProgInfo As System.Windows.Forms.GroupBox
     Friend WithEvents ButtonClearSelected As System.Windows.Forms.Button
-    Friend WithEvents ProgressProcess As System.Windows.Forms.ProgressBar
+    Friend WithEvents ProgressProcess As SafeProgressBar
     Friend WithEvents LabelProcessProg As System.Windows.Forms.Label
     Friend WithEvents LabelPercent As System.Windows.Forms.Label
     Friend WithEvents LabelProgRemT As System.Windows.Forms.Label

@@ -10,5 +10,7 @@ Public Class ConvertTests
         Assert.Equal("320,240", Probe(out, "stream=width,height"))
         Assert.Equal("aac", Probe(out, "stream=codec_name", "a:0"))
         Assert.InRange(Double.Parse(Probe(out, "format=duration", "a:0"), Globalization.CultureInfo.InvariantCulture), 7.5, 8.5)
+        ' The log handed to the user shows the script.
+        Assert.Contains("LanczosResize(320,240)", File.ReadAllText(CStr(GetShared("Userdir")) & "lastrun.log"))
     End Sub
 End Class

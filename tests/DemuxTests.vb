@@ -48,11 +48,16 @@ Public Class DemuxTests
 
     <Fact>
     Public Sub OgmTracksAreDemuxed()
-        Dim src As String = MakeMedia("theora.ogm", 8, "-c:v libtheora -q:v 6 -c:a libvorbis -metadata:s:a:0 language=eng -f ogg")
+        ' English audio is a 440 Hz tone, German 1200 Hz; German is chosen.
+        Dim src As String = MakeMedia("voices.ogm", 8, "-f lavfi -i sine=frequency=1200:duration=8 -map 0:v -map 1:a -map 2:a -c:v libtheora -q:v 6 -c:a libvorbis -metadata:s:a:0 language=eng -metadata:s:a:1 language=ger -f ogg")
         Dim form As M3.M3 = Queue(src)
-        AnswerDialog(Of M3.DialogDemux)(Sub(d) OnUI(d, Sub() d.OK_Button.PerformClick()))
+        AnswerDialog(Of M3.DialogDemux)(Sub(d) OnUI(d, Sub()
+                                                            d.ComboBox2.SelectedIndex = d.ComboBox2.Items.IndexOf("ger")
+                                                            d.OK_Button.PerformClick()
+                                                        End Sub))
         RunFor(60, AddressOf form.GetOGMTracks)
-        Convert(form, src)
+        Dim out As String = Convert(form, src)
+        Assert.True(Level(out, 1200) > Level(out, 440) + 10, "the German track is converted")
     End Sub
 
     <Fact>
@@ -70,5 +75,17 @@ Public Class DemuxTests
         Dim srt As String = Path.Combine(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "m3media")).FullName, "subs.srt")
         File.WriteAllText(srt, "1" & vbLf & "00:00:00,500 --> 00:00:05,000" & vbLf & "Hello Phone" & vbLf & vbLf)
         Return srt
+    End Function
+
+    ''' <summary>The mean volume (dB) of the output's audio around one frequency.</summary>
+    Private Shared Function Level(ByVal file As String, ByVal frequency As Integer) As Double
+        Dim psi As New Diagnostics.ProcessStartInfo("ffmpeg", "-i """ & file & """ -vn -af bandpass=f=" & frequency & ":width_type=h:w=100,volumedetect -f null -")
+        psi.UseShellExecute = False
+        psi.RedirectStandardError = True
+        Using p As Diagnostics.Process = Diagnostics.Process.Start(psi)
+            Dim report As String = p.StandardError.ReadToEnd()
+            p.WaitForExit()
+            Return Double.Parse(report.Substring(report.IndexOf("mean_volume:") + 12).Split(" "c)(1), Globalization.CultureInfo.InvariantCulture)
+        End Using
     End Function
 End Class

@@ -30,13 +30,17 @@ Public Class DvdTests
     Public Sub TitleWithSecondAudioAndSubtitlesConverts()
         Dim form As M3.M3 = NewForm()
         SelectProfile(form, "Phone QVGA 320x240")
+        Dim subs() As String = Nothing
         AddTitles(form, Sub(d)
                             d.ListTitles.SetItemChecked(0, True)
                             d.ListTitles.SetItemChecked(1, True)
                             d.ListTitles.SelectedIndex = 0
                             d.ComboAudio.SelectedIndex = 1
+                            subs = d.ComboSubs.Items.Cast(Of String)().ToArray()
+                            d.ComboSubs.SelectedIndex = 1
                             d.CheckSubs.Checked = True
                         End Sub)
+        Assert.Equal({"0: en", "1: de"}, subs)
         Assert.Equal({"[DVD] DISC - Title 1", "[DVD] DISC - Title 2"}, form.ListBoxFiles.Items.Cast(Of String)().ToArray())
         RunFor(300, AddressOf form.StartProcessing)
         For Each title As String In {"DISC - Title 1", "DISC - Title 2"}
@@ -47,7 +51,16 @@ Public Class DvdTests
         Dim log As String = File.ReadAllText(CStr(GetShared("Userdir")) & "lastrun.log")
         Assert.Contains("-TN=81", log)
         Assert.Contains("RunVobSub.exe", log)
+        ' The German subtitle (the bar at the top) is burned in, not the English one (at the bottom).
+        Dim frame As String = Path.Combine(form.TextBoxDest.Text, "DISC - Title 1.mp4")
+        Assert.True(Brightness(frame, "0") > Brightness(frame, "ih*3/4") + 10, "the German subtitle is shown, the English one not")
     End Sub
+
+    ''' <summary>The mean luma of a quarter of the frame at 2.5 s, from the given row down.</summary>
+    Private Shared Function Brightness(ByVal file As String, ByVal y As String) As Double
+        Dim stats As String = Run("ffmpeg", "-v error -ss 2.5 -i """ & file & """ -frames:v 1 -vf ""crop=iw:ih/4:0:" & y & ",signalstats,metadata=print:key=lavfi.signalstats.YAVG:file=-"" -f null -")
+        Return Double.Parse(stats.Substring(stats.IndexOf("YAVG=") + 5).Split(ChrW(10))(0), Globalization.CultureInfo.InvariantCulture)
+    End Function
 
     <Fact>
     Public Sub IfoFilesGiveTheTitles()

@@ -138,21 +138,26 @@ Public Module Host
 
     ''' <summary>
     ''' The DVD drive stand-in: a disc folder made with ffmpeg, spumux and dvdauthor, holding two
-    ''' titles (title sets): 6 s of 16:9 video with AC3 audio in English (440 Hz) and French
-    ''' (880 Hz) and an English subtitle, and 4 s of 4:3 video with MPEG audio in German.
+    ''' titles (title sets): 6 s of black 16:9 video with AC3 audio in English (440 Hz) and French
+    ''' (880 Hz) and two subtitles, English (a white bar at the bottom) and German (one at the top),
+    ''' and 4 s of 4:3 video with MPEG audio in German.
     ''' </summary>
     Public Function MakeDisc() As String
         Dim dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "m3media", "dvd")).FullName
         If Not File.Exists(Path.Combine(dir, "DISC", "VIDEO_TS", "VIDEO_TS.IFO")) Then
-            File.WriteAllText(Path.Combine(dir, "subs.xml"), "<subpictures><stream><spu start=""00:00:01.00"" end=""00:00:04.00"" image=""sub.png""/></stream></subpictures>")
+            For Each name As String In {"en", "de"}
+                File.WriteAllText(Path.Combine(dir, name & ".xml"), "<subpictures><stream><spu start=""00:00:01.00"" end=""00:00:04.00"" image=""" & name & ".png"" transparent=""000000""/></stream></subpictures>")
+            Next
+            File.WriteAllText(Path.Combine(dir, "white.rgb"), String.Concat(Enumerable.Repeat("ffffff" & vbLf, 16)))
             File.WriteAllText(Path.Combine(dir, "dvd.xml"), "<dvdauthor dest=""DISC/""><vmgm />" &
-                "<titleset><titles><video format=""pal"" aspect=""16:9""/><audio lang=""en""/><audio lang=""fr""/><subpicture lang=""en""/><pgc><vob file=""t1s.mpg""/></pgc></titles></titleset>" &
+                "<titleset><titles><video format=""pal"" aspect=""16:9""/><audio lang=""en""/><audio lang=""fr""/><subpicture lang=""en""/><subpicture lang=""de""/><pgc palette=""white.rgb""><vob file=""t1s.mpg""/></pgc></titles></titleset>" &
                 "<titleset><titles><video format=""pal"" aspect=""4:3""/><audio lang=""de""/><pgc><vob file=""t2.mpg""/></pgc></titles></titleset></dvdauthor>")
+            Dim bar As String = "ffmpeg -v error -y -f lavfi -i color=c=black:size=720x576 -vf drawbox=x=200:y={0}:w=320:h=40:color=white:t=fill -frames:v 1 {1}.png && "
             Run("sh", "-c ""cd '" & dir & "' && " &
-                "ffmpeg -v error -y -f lavfi -i testsrc=size=720x576:rate=25:duration=6 -f lavfi -i sine=frequency=440:duration=6 -f lavfi -i sine=frequency=880:duration=6 -map 0:v -map 1:a -map 2:a -c:v mpeg2video -b:v 3M -aspect 16:9 -c:a ac3 -ac 2 -ar 48000 -b:a 192k -f dvd t1.mpg && " &
+                "ffmpeg -v error -y -f lavfi -i color=c=black:size=720x576:rate=25:duration=6 -f lavfi -i sine=frequency=440:duration=6 -f lavfi -i sine=frequency=880:duration=6 -map 0:v -map 1:a -map 2:a -c:v mpeg2video -b:v 3M -aspect 16:9 -c:a ac3 -ac 2 -ar 48000 -b:a 192k -f dvd t1.mpg && " &
                 "ffmpeg -v error -y -f lavfi -i testsrc2=size=720x576:rate=25:duration=4 -f lavfi -i sine=frequency=660:duration=4 -c:v mpeg2video -b:v 3M -aspect 4:3 -c:a mp2 -ar 48000 -f dvd t2.mpg && " &
-                "ffmpeg -v error -y -f lavfi -i color=c=black@0.0:size=720x576,format=rgba -vf drawbox=x=200:y=480:w=320:h=40:color=white:t=fill -frames:v 1 sub.png && " &
-                "spumux subs.xml < t1.mpg > t1s.mpg 2>/dev/null && VIDEO_FORMAT=PAL dvdauthor -x dvd.xml >/dev/null 2>&1""")
+                String.Format(bar, 480, "en") & String.Format(bar, 40, "de") &
+                "spumux -s 0 en.xml < t1.mpg > t1e.mpg 2>/dev/null && spumux -s 1 de.xml < t1e.mpg > t1s.mpg 2>/dev/null && VIDEO_FORMAT=PAL dvdauthor -x dvd.xml >/dev/null 2>&1""")
         End If
         Return Path.Combine(dir, "DISC", "VIDEO_TS")
     End Function

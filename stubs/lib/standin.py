@@ -51,12 +51,13 @@ def rate(text):
 
 
 def name_process(name):
-    """M3 finds and stops a tool by its process name, as Windows shows it (no .exe)."""
-    try:
-        with open('/proc/self/comm', 'w') as comm:
-            comm.write(name[:15])
-    except OSError:
-        pass
+    """M3 finds and stops a tool by its process name, as Windows shows it (no .exe). Mono takes
+    that name from the running executable, so the stand-in starts again under the interpreter
+    linked as name.exe (lib/named)."""
+    if os.path.basename(sys.executable) != name + '.exe':
+        named = os.path.join(os.path.dirname(os.path.realpath(__file__)), 'named')
+        exe = subprocess.run([named, sys.executable, name], stdout=subprocess.PIPE, check=True).stdout.decode().strip()
+        os.execv(exe, [exe, sys.argv[0]] + sys.argv[1:])
 
 
 def _die_with_parent():
