@@ -17,9 +17,8 @@ Public Class DialogDL
             bNeroDL = False
         Else
             If System.IO.File.Exists(System.IO.Path.GetTempPath + "\nerourl.txt") Then
+                ' The address as CheckNero writes it: the one the browser gave.
                 strUrl = System.IO.File.ReadAllText(System.IO.Path.GetTempPath + "\nerourl.txt")
-                strUrl = Mid(strUrl, 2)
-                strUrl = "ht" + strUrl 'urls are rotated so the executable does not contain a valid url string
             End If
 
             strFile = System.IO.Path.GetTempPath + "\neroaacenc.zip"

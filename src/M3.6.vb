@@ -201,6 +201,9 @@ Partial Public Class M3
             TextBoxMusicBitrate.Text = Convert.ToString(TrackMusicBitrate.Value)
             ComboMusicNormal.SelectedIndex = PrefsAll.iMusicNormal
             TextMusicNormal.Text = PrefsAll.iMusicNormalDb
+            ' The saved size, where the codec choice above showed the profile's maximum.
+            TextVidResX.Text = PrefsAll.iVideoResX
+            TextVidResY.Text = PrefsAll.iVideoResY
             'v8.4.5.8 always require a ResY entry if iWidescreen set to 3 (add letterbox)
             If PrefsAll.iWidescreen = 3 Then
                 TextVidResY.Text = "?"
@@ -225,6 +228,8 @@ Partial Public Class M3
             CheckBoxOverWrite.Checked = PrefsAll.bDontOverwrite
             CheckAppendProf.Checked = PrefsAll.bAppendProf
             CheckBoxDRC.Checked = PrefsAll.bDRC
+            ' The saved rate, where the codec and movie choices above showed the profile's.
+            TextVidFps.Text = PrefsAll.ivideoFps
         End If
 #End Region
     End Sub

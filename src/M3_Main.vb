@@ -795,7 +795,8 @@ Partial Public Class M3
         ' The flag goes on only after UI, profiles and prefs are loaded. Handlers that check
         ' bPrefsInit therefore skip UpdatePrefs during that setup.
         bPrefsInit = True
-        RadioAAC.Checked = True
+        ' The radios show the music format the preferences hold.
+        If ComboMusicCodec.SelectedIndex = 0 Then RadioMP3.Checked = True Else RadioAAC.Checked = True
 
         ' An empty temp setting defaults to an "M3" folder under the system temp path.
         ' CreateDirectory does nothing if the folder already exists.
@@ -862,9 +863,9 @@ Partial Public Class M3
 
     Private Sub ComboProfiles_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboProfiles.SelectedIndexChanged
 
+        ' Pn follows the selection from the start, so the profile shown is the one used.
+        Pn = ComboProfiles.SelectedIndex
         If bPrefsInit Then
-            ' Pn changes only after startup, so the profile lookups below use the current Pn.
-            Pn = ComboProfiles.SelectedIndex
 
             If ComboVidCodec.SelectedIndex = 0 Then
                 TrackVidBitrate.Maximum = profiles(Pn).cXvid.iMaxbit
@@ -950,6 +951,8 @@ Partial Public Class M3
                 If Not IO.File.Exists(Userdir & "\Profiles\" & fi.Name) Then
 
                     FileCopy(OpenFileDialog1.FileName, Userdir & "\Profiles\" & fi.Name)
+                    ' The list is reloaded to show the imported profile, as after the editor.
+                    PopulateProfiles()
 
                 Else
 

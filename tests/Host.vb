@@ -26,9 +26,16 @@ Public Module Host
         Dim dir As String = NewUserdir()
         Directory.CreateDirectory(Path.Combine(dir, "Nero"))
         File.Copy(Path.Combine(Environment.GetEnvironmentVariable("M3_STUBS"), "nero", "neroAacEnc.exe"), Path.Combine(dir, "Nero", "neroAacEnc.exe"))
+        Return StartForm()
+    End Function
+
+    ''' <summary>The main form after the start-up steps, on the current user folder.</summary>
+    Public Function StartForm() As M3.M3
+        Dim dir As String = CStr(GetShared("Userdir")).TrimEnd("\"c)
         SetShared("Homedir", AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c))
         SetShared("NeroEnc", dir & "\Nero\neroAacEnc.exe")
         SetShared("bPrefsInit", False)
+        SetShared("Pn", 0)
         SetShared("Files", Nothing)
         Dim form As New M3.M3
         RunFor(60, Sub()

@@ -22,4 +22,17 @@ Public Class PrefsTests
         Next
         Assert.Equal("898", GetShared("PrefsVersion"))
     End Sub
+
+    <Fact>
+    Public Sub RestoredPhoneIsTheOneUsed()
+        Dim form As M3.M3 = NewForm()
+        SelectProfile(form, "Phone VGA 640x480")
+        CType(GetShared("PrefsAll"), M3.M3.Preferences).SavePrefs()
+        ' A new start on the same user folder converts with the phone it shows.
+        form = StartForm()
+        Assert.Equal("Phone VGA 640x480", form.ComboProfiles.Text)
+        AddFiles(form, MakeMedia("xvid-mp3.avi", 8, "-c:v mpeg4 -vtag XVID -b:v 800k -c:a libmp3lame -b:a 128k"))
+        RunFor(180, AddressOf form.StartProcessing)
+        Assert.Equal("640,480", Probe(Path.Combine(form.TextBoxDest.Text, "xvid-mp3.mp4"), "stream=width,height"))
+    End Sub
 End Class

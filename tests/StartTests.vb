@@ -57,22 +57,70 @@ Public Class StartTests
 
     ''' <summary>
     ''' With the update server stand-in offering 899, the start asks; Yes, then No to the automatic
-    ''' download, opens the installer's address in the browser and closes M3.
+    ''' download, opens the installer's address in the browser and closes M3; Yes, then Yes,
+    ''' downloads the installer and runs it as M3 closes.
     ''' </summary>
     <Fact>
-    Public Sub NewerVersionIsOfferedAndOpenedInTheBrowser()
-        Dim home As String = PreparedHome()
-        Using server As Diagnostics.Process = Diagnostics.Process.Start("python3", """" & Path.Combine(Environment.GetEnvironmentVariable("M3_STUBS"), "update", "server") & """ 899 8932"),
-              m3 As Diagnostics.Process = StartM3(home, "http://127.0.0.1:8932")
+    Public Sub NewerVersionIsOfferedOpenedInTheBrowserOrInstalled()
+        For Each automatic As Boolean In {False, True}
+            Dim home As String = PreparedHome()
+            Using server As Diagnostics.Process = Diagnostics.Process.Start("python3", """" & Path.Combine(Environment.GetEnvironmentVariable("M3_STUBS"), "update", "server") & """ 899 8932"),
+                  m3 As Diagnostics.Process = StartM3(home, "http://127.0.0.1:8932")
+                Try
+                    Assert.Contains("M³ Updater", WaitForWindow("Updater", m3))
+                    Run("xdotool", "key Return")
+                    Threading.Thread.Sleep(2000)
+                    Run("xdotool", If(automatic, "key Return", "key Tab Return"))
+                    Assert.True(m3.WaitForExit(20000), "M3 closes for the update")
+                    If automatic Then
+                        Assert.StartsWith("installer ran: " & Path.GetTempPath(), File.ReadAllText(Path.Combine(home, "m3-installer.log")))
+                    Else
+                        Assert.Equal("http://updates.example/w900i/m3-setup.exe", File.ReadAllText(Path.Combine(home, "m3-browser.log")).Trim())
+                    End If
+                Finally
+                    If Not m3.HasExited Then m3.Kill()
+                    server.Kill()
+                End Try
+            End Using
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The first start's automatic install of the Nero encoder: Yes to the install, the browser
+    ''' gives the zip's address, DialogDL downloads it from the server stand-in and the encoder is
+    ''' installed from it.
+    ''' </summary>
+    <Fact>
+    Public Sub NeroEncoderIsDownloadedAndInstalled()
+        Dim dir As String = NewUserdir()
+        SetShared("Homedir", AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c))
+        If File.Exists(Path.GetTempPath() & "m3-version.txt") Then File.Delete(Path.GetTempPath() & "m3-version.txt")
+        Using server As Diagnostics.Process = Diagnostics.Process.Start("python3", """" & Path.Combine(Environment.GetEnvironmentVariable("M3_STUBS"), "update", "server") & """ 899 8933")
             Try
-                Assert.Contains("M³ Updater", WaitForWindow("Updater", m3))
-                Run("xdotool", "key Return")
-                Threading.Thread.Sleep(2000)
-                Run("xdotool", "key Tab Return")
-                Assert.True(m3.WaitForExit(20000), "M3 closes for the update")
-                Assert.Equal("http://updates.example/w900i/m3-setup.exe", File.ReadAllText(Path.Combine(home, "m3-browser.log")).Trim())
+                AnswerDialog(Of M3.DialogNero)(Sub(d) OnUI(d, Sub()
+                                                                  GetType(M3.DialogNero).GetField("strUrl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(d, "http://127.0.0.1:8933/nero/NeroDigitalAudio.zip")
+                                                                  d.DialogResult = DialogResult.OK
+                                                              End Sub))
+                ' The question is a message box titled M3; Return answers Yes.
+                Dim yes As New Threading.Thread(Sub()
+                                                    For i As Integer = 1 To 60
+                                                        Threading.Thread.Sleep(500)
+                                                        If XWindows().Trim() = "M3" Then
+                                                            Threading.Thread.Sleep(500)
+                                                            Run("xdotool", "key Return")
+                                                            Exit Sub
+                                                        End If
+                                                    Next
+                                                End Sub)
+                yes.IsBackground = True
+                yes.Start()
+                Dim form As New M3.M3
+                RunFor(60, Sub()
+                               form.createUserDirs()
+                               form.CheckNero()
+                           End Sub)
+                Assert.True(File.Exists(Path.Combine(dir, "Nero", "neroAacEnc.exe")))
             Finally
-                If Not m3.HasExited Then m3.Kill()
                 server.Kill()
             End Try
         End Using

@@ -9,6 +9,7 @@
 #include <errno.h>
 #include <stdlib.h>
 #include <string.h>
+#include <strings.h>
 #include <sys/stat.h>
 #include <unistd.h>
 
@@ -52,6 +53,20 @@ int execve(const char *path, char *const argv[], char *const envp[])
 	struct stat st;
 	int url = is_url(path);
 	if (url || (stat(path, &st) == 0 && (S_ISDIR(st.st_mode) || !(st.st_mode & 0111)))) {
+		/* A downloaded program (a .exe the download left without the executable bit) is run as
+		 * Windows' shell runs it, with sh as the other .exe stand-ins run. */
+		size_t len = strlen(path);
+		if (!url && S_ISREG(st.st_mode) && len > 4 && strcasecmp(path + len - 4, ".exe") == 0) {
+			int argc = 0;
+			while (argv[argc])
+				argc++;
+			char *args[argc + 2];
+			args[0] = "/bin/sh";
+			args[1] = (char *)path;
+			for (int i = 1; i <= argc; i++)
+				args[i + 1] = argv[i];
+			return real("/bin/sh", args, envp);
+		}
 		static char opener[4096];
 		const char *dir = getenv("M3_SHELL_DIR");
 		strcat(strcpy(opener, dir ? dir : "/usr/bin"), "/xdg-open");
