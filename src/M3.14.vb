@@ -301,6 +301,11 @@ End Class
             Public strDVRMStoolPath As String
             Public bDRC As Boolean
 
+            ''' <summary>A copy of these settings, for a file that changes its own.</summary>
+            Function Copy() As Preferences
+                Return CType(MemberwiseClone(), Preferences)
+            End Function
+
             ''' <summary>
             ''' Writes every field as name=value, after the running version.
             ''' </summary>

@@ -53,8 +53,10 @@ Partial Public Class File
 
         End If
         ' Caps the target rate at the source rate, so the rate is never raised. A source rate of 0
-        ' means it is unknown, and then the profile rate is kept.
+        ' means it is unknown, and then the profile rate is kept. The cap goes into this file's own
+        ' copy of the settings, which other files may share.
         If fSourceFps < Files(n).Prefs.ivideoFps And fSourceFps > 0.0 Then
+            Files(n).Prefs = Files(n).Prefs.Copy()
             Files(n).Prefs.ivideoFps = fSourceFps
         End If
         ' Widescreen mode 3 derives the height from the source aspect. The Double is rounded when

@@ -13,4 +13,16 @@ Public Class ConvertTests
         ' The log handed to the user shows the script.
         Assert.Contains("LanczosResize(320,240)", File.ReadAllText(CStr(GetShared("Userdir")) & "lastrun.log"))
     End Sub
+
+    <Fact>
+    Public Sub EachFileKeepsItsOwnRate()
+        ' A 15 fps source is not raised to the profile's 25 fps; the 25 fps file after it keeps 25.
+        Dim form As M3.M3 = NewForm()
+        SelectProfile(form, "Phone VGA 640x480")
+        AddFiles(form, MakeMedia("slow.3gp", 8, "-r 15 -c:v mpeg4 -c:a aac -ar 22050"), MakeMedia("xvid-mp3.avi", 8, "-c:v mpeg4 -vtag XVID -b:v 800k -c:a libmp3lame -b:a 128k"))
+        RunFor(240, AddressOf form.StartProcessing)
+        For Each result As String() In {New String() {"slow.mp4", "15/1"}, New String() {"xvid-mp3.mp4", "25/1"}}
+            Assert.Equal("640,480," & result(1), Probe(Path.Combine(form.TextBoxDest.Text, result(0)), "stream=width,height,r_frame_rate"))
+        Next
+    End Sub
 End Class

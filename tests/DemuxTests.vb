@@ -68,6 +68,9 @@ Public Class DemuxTests
             form.CheckDVRMStool.Checked = cut
             Convert(form, src)
             Assert.Equal(cut, File.ReadAllText(CStr(GetShared("Userdir")) & "lastrun.log").Contains("DVRMStoMPEG.exe"))
+            ' The recording is described through a script, with the size of the clip it loads.
+            Dim f As M3.M3.File = CType(GetShared("Files"), M3.M3.File())(0)
+            Assert.Equal({640, 480}, {f.iSourceWidth, f.iSourceHeight})
         Next
     End Sub
 

@@ -5,7 +5,7 @@ over."""
 import re
 import subprocess
 
-from standin import winpath, probe, streams, rate
+from standin import winpath, probe, streams, rate, FFMPEG
 
 SOURCES = {'directshowsource', 'qtinput', 'avisource', 'mpeg2source', 'wavsource', 'nicac3source',
            'nicmpasource'}
@@ -276,3 +276,13 @@ class Script:
 
     def fps(self):
         return self.last.fps if self.last else 0.0
+
+    def size(self):
+        """The width and height of the script's video as its filters make them: ffmpeg renders
+        one frame and names the size of its output."""
+        if not (self.last and self.last.v):
+            return 0, 0
+        err = subprocess.run(FFMPEG + self.ffmpeg_args(audio=False) + ['-frames:v', '1', '-f', 'null', '-'],
+                             stdout=subprocess.DEVNULL, stderr=subprocess.PIPE).stderr.decode(errors='replace')
+        m = re.search(r'Output #0.*?Video: .*?(\d+)x(\d+)', err, re.S)
+        return (int(m.group(1)), int(m.group(2))) if m else (0, 0)
