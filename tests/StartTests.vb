@@ -68,9 +68,11 @@ Public Class StartTests
                   m3 As Diagnostics.Process = StartM3(home, "http://127.0.0.1:8932")
                 Try
                     Assert.Contains("M³ Updater", WaitForWindow("Updater", m3))
-                    Run("xdotool", "key Return")
+                    ' With no window manager keys go to the window under the pointer: the message
+                    ' boxes stand in the middle of the screen.
+                    Run("xdotool", "mousemove 640 512 key Return")
                     Threading.Thread.Sleep(2000)
-                    Run("xdotool", If(automatic, "key Return", "key Tab Return"))
+                    Run("xdotool", If(automatic, "mousemove 640 512 key Return", "mousemove 640 512 key Tab Return"))
                     Assert.True(m3.WaitForExit(20000), "M3 closes for the update")
                     If automatic Then
                         Assert.StartsWith("installer ran: " & Path.GetTempPath(), File.ReadAllText(Path.Combine(home, "m3-installer.log")))
@@ -101,13 +103,14 @@ Public Class StartTests
                                                                   GetType(M3.DialogNero).GetField("strUrl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(d, "http://127.0.0.1:8933/nero/NeroDigitalAudio.zip")
                                                                   d.DialogResult = DialogResult.OK
                                                               End Sub))
-                ' The question is a message box titled M3; Return answers Yes.
+                ' The question is a message box titled M3, in the middle of the screen; Return
+                ' answers Yes.
                 Dim yes As New Threading.Thread(Sub()
                                                     For i As Integer = 1 To 60
                                                         Threading.Thread.Sleep(500)
                                                         If XWindows().Trim() = "M3" Then
                                                             Threading.Thread.Sleep(500)
-                                                            Run("xdotool", "key Return")
+                                                            Run("xdotool", "mousemove 640 512 key Return")
                                                             Exit Sub
                                                         End If
                                                     Next

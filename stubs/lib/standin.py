@@ -111,9 +111,10 @@ def mp4_add(out, src, src_args=(), ids=None):
     return code
 
 
-def old_progress(args):
+def old_progress(args, frames=None):
     """Runs ffmpeg and passes its messages on with the progress time in seconds
-    ("time=130.03"), as the old ffmpeg printed it."""
+    ("time=130.03"), as the old ffmpeg printed it; with frames, a layout such as "%d: time=", each
+    progress line is given in that layout with its frame count, as an encoder prints it."""
     child = subprocess.Popen(FFMPEG + args, stderr=subprocess.PIPE,
                              preexec_fn=_die_with_parent)
     pending = b''
@@ -127,6 +128,9 @@ def old_progress(args):
         for text, end in zip(parts[0::2], parts[1::2]):
             text = re.sub(rb'time=(\d+):(\d+):(\d+\.\d+)',
                           lambda m: b'time=%.2f' % (int(m.group(1)) * 3600 + int(m.group(2)) * 60 + float(m.group(3))), text)
+            frame = re.search(rb'frame=\s*(\d+)', text) if frames else None
+            if frame:
+                text, end = (frames % int(frame.group(1))).encode(), b'\n'
             sys.stderr.buffer.write(text + end)
         sys.stderr.flush()
     sys.stderr.buffer.write(pending)
