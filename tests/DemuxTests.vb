@@ -80,15 +80,9 @@ Public Class DemuxTests
         Return srt
     End Function
 
-    ''' <summary>The mean volume (dB) of the output's audio around one frequency.</summary>
+    ''' <summary>The RMS level (dB) of the output's audio around one frequency.</summary>
     Private Shared Function Level(ByVal file As String, ByVal frequency As Integer) As Double
-        Dim psi As New Diagnostics.ProcessStartInfo("ffmpeg", "-i """ & file & """ -vn -af bandpass=f=" & frequency & ":width_type=h:w=100,volumedetect -f null -")
-        psi.UseShellExecute = False
-        psi.RedirectStandardError = True
-        Using p As Diagnostics.Process = Diagnostics.Process.Start(psi)
-            Dim report As String = p.StandardError.ReadToEnd()
-            p.WaitForExit()
-            Return Double.Parse(report.Substring(report.IndexOf("mean_volume:") + 12).Split(" "c)(1), Globalization.CultureInfo.InvariantCulture)
-        End Using
+        Dim levels() As String = Run("ffmpeg", "-v error -i """ & file & """ -vn -af ""bandpass=f=" & frequency & ":width_type=h:w=100,astats=metadata=1:reset=0,ametadata=print:key=lavfi.astats.Overall.RMS_level:file=-"" -f null -").Trim().Split("="c)
+        Return Double.Parse(levels(levels.Length - 1), Globalization.CultureInfo.InvariantCulture)
     End Function
 End Class
