@@ -623,7 +623,7 @@ Partial Public Class M3
     ''' <summary>Visual Basic's MsgBox, shown on the main window's thread and answered to the caller.</summary>
     Private Shared Function MsgBox(ByVal Prompt As Object, Optional ByVal Buttons As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional ByVal Title As Object = Nothing) As MsgBoxResult
         If Application.OpenForms.Count > 0 AndAlso Application.OpenForms(0).InvokeRequired Then
-            Return CType(Application.OpenForms(0).Invoke(New Func(Of Object, MsgBoxStyle, Object, MsgBoxResult)(AddressOf Interaction.MsgBox), Prompt, Buttons, Title), MsgBoxResult)
+            Return CType(Application.OpenForms(0).Invoke(New Func(Of MsgBoxResult)(Function() Interaction.MsgBox(Prompt, Buttons, Title))), MsgBoxResult)
         End If
         Return Interaction.MsgBox(Prompt, Buttons, Title)
     End Function

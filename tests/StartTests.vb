@@ -71,7 +71,7 @@ Public Class StartTests
                     ' With no window manager keys go to the window under the pointer: the message
                     ' boxes stand in the middle of the screen.
                     Run("xdotool", "mousemove 640 512 key Return")
-                    Threading.Thread.Sleep(2000)
+                    Assert.Contains("M3", WaitForWindow("M3", m3).Split(CChar(vbLf)))
                     Run("xdotool", If(automatic, "mousemove 640 512 key Return", "mousemove 640 512 key Tab Return"))
                     Assert.True(m3.WaitForExit(20000), "M3 closes for the update")
                     If automatic Then
