@@ -1,6 +1,8 @@
 Public Class DialogNero
 
     Private strUrl As String
+    ' The title of the page showing: Mono's browser drops its Document before Navigating.
+    Private strTitle As String
     Private Shared homedir As String = CurDir()
 
     ''' <summary>
@@ -24,6 +26,7 @@ Public Class DialogNero
 
     Private Sub WebBrowser1_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
         ' The browser stays hidden unless the loaded page's title contains "Nero".
+        strTitle = WebBrowser1.Document.Title
         If InStr(WebBrowser1.Document.Title, "Nero", CompareMethod.Text) Then
             WebBrowser1.Visible = True
         End If
@@ -33,7 +36,7 @@ Public Class DialogNero
 
     Private Sub WebBrowser1_Navigating(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserNavigatingEventArgs) Handles WebBrowser1.Navigating
 
-        If InStr(WebBrowser1.Document.Title, "Nero", CompareMethod.Text) Then
+        If InStr(strTitle, "Nero", CompareMethod.Text) Then
             ' The zip link is not followed; its address is kept for TheUrl and the dialog closes
             ' with OK.
             If Not InStr(e.Url.AbsoluteUri, "NeroDigitalAudio.zip", CompareMethod.Text) = 0 Then

@@ -88,21 +88,21 @@ Public Class StartTests
     End Sub
 
     ''' <summary>
-    ''' The first start's automatic install of the Nero encoder: Yes to the install, the browser
-    ''' gives the zip's address, DialogDL downloads it from the server stand-in and the encoder is
-    ''' installed from it.
+    ''' The first start's automatic install of the Nero encoder: Yes to the install, DialogNero's
+    ''' browser shows Nero's page (from the server stand-in, through the proxy) and a click on its
+    ''' zip link gives the zip's address; DialogDL downloads it and the encoder is installed from it.
     ''' </summary>
     <Fact>
     Public Sub NeroEncoderIsDownloadedAndInstalled()
         Dim dir As String = NewUserdir()
         SetShared("Homedir", AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c))
         If File.Exists(Path.GetTempPath() & "m3-version.txt") Then File.Delete(Path.GetTempPath() & "m3-version.txt")
+        Dim proxy As Net.IWebProxy = Net.WebRequest.DefaultWebProxy
         Using server As Diagnostics.Process = Diagnostics.Process.Start("python3", """" & Path.Combine(Environment.GetEnvironmentVariable("M3_STUBS"), "update", "server") & """ 899 8933")
             Try
-                AnswerDialog(Of M3.DialogNero)(Sub(d) OnUI(d, Sub()
-                                                                  GetType(M3.DialogNero).GetField("strUrl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(d, "http://127.0.0.1:8933/nero/NeroDigitalAudio.zip")
-                                                                  d.DialogResult = DialogResult.OK
-                                                              End Sub))
+                ' As http_proxy leads M3's requests under the start script.
+                Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:8933")
+                AnswerDialog(Of M3.DialogNero)(Sub(d) ClickLink(d, "NeroDigitalAudio.zip"))
                 ' The question is a message box titled M3, in the middle of the screen; Return
                 ' answers Yes.
                 Dim yes As New Threading.Thread(Sub()
@@ -124,9 +124,30 @@ Public Class StartTests
                            End Sub)
                 Assert.True(File.Exists(Path.Combine(dir, "Nero", "neroAacEnc.exe")))
             Finally
+                Net.WebRequest.DefaultWebProxy = proxy
                 server.Kill()
             End Try
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Clicks with the pointer, as a user does, the link whose address ends with the text on the
+    ''' page that DialogNero's browser shows, once the browser shows it.
+    ''' </summary>
+    Private Shared Sub ClickLink(ByVal d As M3.DialogNero, ByVal ending As String)
+        For i As Integer = 1 To 100
+            Dim where As Drawing.Point = Nothing
+            OnUI(d, Sub()
+                        For Each link As LinkLabel In d.WebBrowser1.Controls
+                            If link.Visible AndAlso CStr(link.Links(0).LinkData).EndsWith(ending) Then where = link.PointToScreen(New Drawing.Point(5, link.Height \ 2))
+                        Next
+                    End Sub)
+            If Not where.IsEmpty Then
+                Run("xdotool", "mousemove " & where.X & " " & where.Y & " click 1")
+                Exit Sub
+            End If
+            Threading.Thread.Sleep(100)
+        Next
     End Sub
 
     ''' <summary>The names of the visible top-level windows, one a line.</summary>
