@@ -27,7 +27,7 @@ Public Class DialogNero
     Private Sub WebBrowser1_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
         ' The browser stays hidden unless the loaded page's title contains "Nero".
         strTitle = WebBrowser1.Document.Title
-        If InStr(WebBrowser1.Document.Title, "Nero", CompareMethod.Text) Then
+        If InStr(strTitle, "Nero", CompareMethod.Text) Then
             WebBrowser1.Visible = True
         End If
 

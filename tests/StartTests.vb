@@ -106,14 +106,7 @@ Public Class StartTests
                 ' The question is a message box titled M3, in the middle of the screen; Return
                 ' answers Yes.
                 Dim yes As New Threading.Thread(Sub()
-                                                    For i As Integer = 1 To 60
-                                                        Threading.Thread.Sleep(500)
-                                                        If XWindows().Trim() = "M3" Then
-                                                            Threading.Thread.Sleep(500)
-                                                            Run("xdotool", "mousemove 640 512 key Return")
-                                                            Exit Sub
-                                                        End If
-                                                    Next
+                                                    If WaitForWindow("M3", Diagnostics.Process.GetCurrentProcess()).Split(CChar(vbLf)).Contains("M3") Then Run("xdotool", "mousemove 640 512 key Return")
                                                 End Sub)
                 yes.IsBackground = True
                 yes.Start()
