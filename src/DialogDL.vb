@@ -26,20 +26,29 @@ Public Class DialogDL
         End If
 
         Dim reqFile = CType(WebRequest.Create((strUrl)), HttpWebRequest)
-        Dim resFileStream = CType(reqFile.GetResponse(), HttpWebResponse)
+        Dim resFileStream As HttpWebResponse
+        Try
+            resFileStream = CType(reqFile.GetResponse(), HttpWebResponse)
+        Catch ex As WebException
+            ' Nothing to download: the dialog closes and the caller finds no file.
+            Invoke(New MethodInvoker(AddressOf Close))
+            Exit Sub
+        End Try
         Do While resFileStream.StatusDescription = ""
             Threading.Thread.Sleep(100)
         Loop
 
         uriUpdate = New Uri(strUrl)
         length = CInt(resFileStream.ContentLength)
+        resFileStream.Close()
         ' The dialog's controls change on its own thread (Mono's WinForms is not thread-safe).
-        Invoke(New MethodInvoker(Sub() ProgressBar1.Maximum = length))
+        ' A server that gives no length (-1) leaves the bar as it is.
+        If length > 0 Then Invoke(New MethodInvoker(Sub() ProgressBar1.Maximum = length))
 
         Dim thread As Threading.Thread = New Threading.Thread(AddressOf downloadfile)
         thread.Start()
 
-        Do While Not System.IO.File.Exists(strFile)
+        Do While Not System.IO.File.Exists(strFile) AndAlso thread.IsAlive
             Threading.Thread.Sleep(100)
         Loop
 
@@ -69,7 +78,11 @@ Public Class DialogDL
 
     Public Sub downloadfile()
         Dim client As New System.Net.WebClient()
-        client.DownloadFile(uriUpdate, strFile)
+        Try
+            client.DownloadFile(uriUpdate, strFile)
+        Catch ex As WebException
+        End Try
+        client.Dispose()
     End Sub
 
     Private Sub DialogDL_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown

@@ -6,8 +6,8 @@ Public Class DialogNero
     Private Shared homedir As String = CurDir()
 
     ''' <summary>
-    ''' With no control box the dialog has no close button; it ends only through one of the two
-    ''' links handled in Navigating.
+    ''' With no control box the dialog has no close button while Nero's page shows; it ends
+    ''' through one of the two links handled in Navigating. Another page, or none, gives it one.
     ''' </summary>
     Public Sub New()
 
@@ -29,6 +29,8 @@ Public Class DialogNero
         strTitle = WebBrowser1.Document.Title
         If InStr(strTitle, "Nero", CompareMethod.Text) Then
             WebBrowser1.Visible = True
+        Else
+            ControlBox = True
         End If
 
         WebBrowser1.Document.Window.ScrollTo(235, 200)

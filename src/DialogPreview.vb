@@ -6,23 +6,26 @@ Public Class DialogPreview
     Private Sub DialogPreview_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Outurl = M3.GetPreviewOut()
         Srcurl = M3.GetPreviewSrc()
-        ' Both worker threads set control properties directly; this line lets them do so without
-        ' an InvalidOperationException.
+        ' Both worker threads hand what they read and set on the players and controls to the
+        ' dialog's thread (Invoke).
         System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
         wmpthread.Start()
         wmpwatchthread.Start()
     End Sub
     Public Sub wmplaunch()
         System.Threading.Thread.Sleep(100)
-        AxWindowsMediaPlayerOut.stretchToFit = True
-        AxWindowsMediaPlayerOut.settings.volume = 0
-        ' The output is muted and only the source is heard.
-        AxWindowsMediaPlayerOut.URL = Outurl
-        AxWindowsMediaPlayerSrc.stretchToFit = True
-        AxWindowsMediaPlayerSrc.settings.volume = 100
-        AxWindowsMediaPlayerSrc.URL = Srcurl
-        ' The source stays paused so that only the output plays until Play is pressed.
-        AxWindowsMediaPlayerSrc.Ctlcontrols.pause()
+        Invoke(New MethodInvoker(Sub()
+                                     AxWindowsMediaPlayerOut.stretchToFit = True
+                                     AxWindowsMediaPlayerOut.settings.volume = 0
+                                     ' The output is muted and only the source is heard.
+                                     AxWindowsMediaPlayerOut.URL = Outurl
+                                     AxWindowsMediaPlayerSrc.stretchToFit = True
+                                     AxWindowsMediaPlayerSrc.settings.volume = 100
+                                     AxWindowsMediaPlayerSrc.URL = Srcurl
+                                     ' The source stays paused so that only the output plays until
+                                     ' Play is pressed.
+                                     AxWindowsMediaPlayerSrc.Ctlcontrols.pause()
+                                 End Sub))
     End Sub
     ''' <summary>
     ''' Runs until the form closes, where FormClosing aborts it. Every 100 ms it copies the output
@@ -33,21 +36,24 @@ Public Class DialogPreview
         While (1 = 1)
 
             System.Threading.Thread.Sleep(100)
-            ' Until the output position first rises above zero, both players are held at the
-            ' start. After that the flag stays True and the reset stops.
-            If buttons = False Then
-                AxWindowsMediaPlayerOut.Ctlcontrols.currentPosition = 0
-                AxWindowsMediaPlayerSrc.Ctlcontrols.currentPosition = 0
-            End If
-
-            LabelTime.Text = AxWindowsMediaPlayerOut.Ctlcontrols.currentPositionString
-            If AxWindowsMediaPlayerOut.Ctlcontrols.currentPosition > 0 Then
-                buttons = True
-                TrackBarSkip.Enabled = True
-                ' The seek bar counts whole seconds, so a 93.7 s duration gives a maximum of 94.
-                TrackBarSkip.Maximum = CInt(AxWindowsMediaPlayerOut.currentMedia.duration)
-                TrackBarSkip.Value = CInt(AxWindowsMediaPlayerOut.Ctlcontrols.currentPosition)
-            End If
+            Invoke(New MethodInvoker(Sub()
+                                         LabelTime.Text = AxWindowsMediaPlayerOut.Ctlcontrols.currentPositionString
+                                         If AxWindowsMediaPlayerOut.Ctlcontrols.currentPosition > 0 Then
+                                             buttons = True
+                                             TrackBarSkip.Enabled = True
+                                             ' The seek bar counts whole seconds, so a 93.7 s duration
+                                             ' gives a maximum of 94.
+                                             TrackBarSkip.Maximum = CInt(AxWindowsMediaPlayerOut.currentMedia.duration)
+                                             TrackBarSkip.Value = CInt(AxWindowsMediaPlayerOut.Ctlcontrols.currentPosition)
+                                         End If
+                                         ' Until the output position first rises above zero, both
+                                         ' players are held at the start. After that the flag stays
+                                         ' True and the reset stops.
+                                         If buttons = False Then
+                                             AxWindowsMediaPlayerOut.Ctlcontrols.currentPosition = 0
+                                             AxWindowsMediaPlayerSrc.Ctlcontrols.currentPosition = 0
+                                         End If
+                                     End Sub))
         End While
 
     End Sub

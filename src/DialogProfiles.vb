@@ -61,6 +61,7 @@ Public Class DialogProfiles
         Catch ex As Exception
             MsgBox("error finding profile files" & vbCrLf & vbCrLf & ex.ToString)
         End Try
+        If files Is Nothing Then Exit Sub
 
         Dim npv As Integer = 0
         If Not profiles Is Nothing Then npv = profiles.Length
@@ -596,9 +597,9 @@ Public Class DialogProfiles
             FileCopy(profdir & "\" & profiles(ComboNewProf.SelectedIndex).strName & ".m3p", DialogProfiles.profdir & "\" & test.profilename & ".m3p")
             Me.GetProfiles()
             UpdateProfList()
-            ' Selects the last entry of the edit list, which fires
+            ' Selects the new profile in the edit list, which fires
             ' ComboEditProf_SelectedIndexChanged and fills the form.
-            ComboEditProf.SelectedIndex = profiles.Length - iStartuser - 1
+            ComboEditProf.SelectedIndex = ComboEditProf.Items.IndexOf(test.profilename)
         End If
         test.Dispose()
     End Sub

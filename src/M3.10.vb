@@ -150,6 +150,16 @@ Partial Public Class M3
 
         End If
 
+        ' Every ffmpeg line reaches the ffmpeg log, throttled or not, and write or flush
+        ' failures are ignored.
+        If sProc = "ffmpeg" Then
+            Try
+                oFfmpeg.WriteLine(outstring)
+                oFfmpeg.Flush()
+            Catch
+            End Try
+        End If
+
         If timerefresh.TotalSeconds > 0.2 Then
             If sProc = "bepipe" Then
 
@@ -187,14 +197,6 @@ Partial Public Class M3
 
             ' ffmpeg
             If sProc = "ffmpeg" Then
-                ' Only lines that pass the 0.2 second throttle reach the ffmpeg log, and write or
-                ' flush failures are ignored.
-                Try
-                    oFfmpeg.WriteLine(outstring)
-                    oFfmpeg.Flush()
-                Catch
-                End Try
-
                 ProgressProcess.Maximum = 100
                 Try
                     ' Skips lines without "time=" and also skips when the source length is zero,
@@ -475,9 +477,9 @@ Partial Public Class M3
 
                 If InStr(outstring, "%", CompareMethod.Text) <> 0 Then
 
-                    ' Takes the two characters just before "%", for example "45" from "Progress:
-                    ' 45%".
-                    Dim newpercentage As Double = CDbl(Mid(outstring, InStr(outstring, "%", CompareMethod.Text) - 2, 2))
+                    ' Takes the number between the last space and "%", for example "45" from
+                    ' "Progress: 45%" and "100" from "Progress: 100%".
+                    Dim newpercentage As Double = Val(Mid(outstring, InStrRev(outstring, " ", InStr(outstring, "%", CompareMethod.Text)) + 1))
                     Dim iCurDecode As Integer = newpercentage
                     If newpercentage < 2 Then
                         ' start countdown of time

@@ -8,6 +8,7 @@ Partial Public Class M3
 
     Public Sub ProcessRunner(ByVal sExe As String, ByVal sArg As String)
 
+        If Not CurrentProcess Is Nothing Then CurrentProcess.Dispose()
         CurrentProcess = New Process
         Dim CPstartInfo As New ProcessStartInfo
         starttime = Now
@@ -114,7 +115,7 @@ Partial Public Class M3
                                 End Try
                                 ' Progress updates only while exactly one file with the audio
                                 ' codec's extension is in the temp dvd folder.
-                                If dvdtfiles.Length = 1 Then
+                                If Not dvdtfiles Is Nothing AndAlso dvdtfiles.Length = 1 Then
                                     ' Progress is the demuxed audio size in KB over the expected
                                     ' size, taking iAudioBitrate / 8 as KB per second and
                                     ' iSourceLength as seconds. At 192 for 3600 s the expected
@@ -179,6 +180,7 @@ Partial Public Class M3
                 Loop Until x > Files(n).DVD.vobs.Length - 1
                 Do
                     Thread.Sleep(200)
+                    fileinftemp = Nothing
 
                     Try '# temp dir main files: \VTS_01_1.VOB 2.vob . . .
                         If IO.File.Exists(Files(n).Prefs.strTempPath & "\dvd\VTS_01_" & Partnumber & ".vob") Then
@@ -190,7 +192,8 @@ Partial Public Class M3
 
                     ' An output part at or above 1073741800 bytes counts as finished, and the next
                     ' VTS_01_ part is tracked. Below that, part N is measured against the size of
-                    ' source vobs(N - 1).
+                    ' source vobs(N - 1). A part not written yet is waited for.
+                    If fileinftemp Is Nothing Then Continue Do
                     If fileinftemp.Length < 1073741800 Then
                         percent = (fileinftemp.Length / Vobsizecounter(Partnumber - 1)) * 100
                         roughpercent = percent
@@ -471,39 +474,44 @@ Partial Public Class M3
         starttime = Now
         ' Held in the shared Input and Output fields so CancelProcess can close them mid-copy.
         Input = New IO.FileStream(FileIn, FileMode.Open, FileAccess.Read)
-        Output = New IO.FileStream(FileOut, FileMode.Create, FileAccess.Write)
-        ' Reads 1024 bytes at a time, so nbyte counts KB and matches the KB-based Maximum set
-        ' above. Updating every 2048 reads refreshes the UI once per 2 MB.
-        Dim bytesRead As Integer = 1024
-        Dim buf(bytesRead - 1) As Byte, nbyte As Integer = 0
-        bytesRead = Input.Read(buf, 0, bytesRead)
-        Do Until bytesRead = 0
-            nbyte = nbyte + 1
-            Output.Write(buf, 0, bytesRead)
+        ' Both files are closed however the copy ends.
+        Try
+            Output = New IO.FileStream(FileOut, FileMode.Create, FileAccess.Write)
+            ' Reads 1024 bytes at a time, so nbyte counts KB and matches the KB-based Maximum set
+            ' above. Updating every 2048 reads refreshes the UI once per 2 MB.
+            Dim bytesRead As Integer = 1024
+            Dim buf(bytesRead - 1) As Byte, nbyte As Integer = 0
             bytesRead = Input.Read(buf, 0, bytesRead)
-            If nbyte Mod 2048 = 0 Then
-                ' Value may never exceed Maximum, which was rounded from the file size.
-                If ProgressProcess.Value < ProgressProcess.Maximum Then ProgressProcess.Value = nbyte
-                If ProgressProcess.Maximum > 0 Then
-                    Dim percent As Double = (ProgressProcess.Value / ProgressProcess.Maximum * 100)
-                    Dim roughpercent As Integer = percent
-                    LabelPercent.Text = roughpercent & "%"
+            Do Until bytesRead = 0
+                nbyte = nbyte + 1
+                Output.Write(buf, 0, bytesRead)
+                bytesRead = Input.Read(buf, 0, bytesRead)
+                If nbyte Mod 2048 = 0 Then
+                    ' Value may never exceed Maximum, which was rounded from the file size.
+                    If ProgressProcess.Value < ProgressProcess.Maximum Then ProgressProcess.Value = nbyte
+                    If ProgressProcess.Maximum > 0 Then
+                        Dim percent As Double = (ProgressProcess.Value / ProgressProcess.Maximum * 100)
+                        Dim roughpercent As Integer = percent
+                        LabelPercent.Text = roughpercent & "%"
 
-                    time = Now()
-                    Dim tmr As TimeSpan
-                    tmr = time.Subtract(starttime)
-                    Dim ts As TimeSpan
-                    Try
-                        ts = New TimeSpan(CType((tmr.Ticks * (100 / percent)) - (tmr.Ticks), Long))
-                    Catch
-                    End Try
-                    LabelProgRemT.Text = Mid(ts.ToString, 1, 8)
-                    If tmr.TotalSeconds > 0.5 Then LabelProgRateFig.Text = Convert.ToInt32(((Files(n).iSourceLength / 100 * percent) / tmr.TotalSeconds) / 5) & "MB/s"
+                        time = Now()
+                        Dim tmr As TimeSpan
+                        tmr = time.Subtract(starttime)
+                        Dim ts As TimeSpan
+                        Try
+                            ts = New TimeSpan(CType((tmr.Ticks * (100 / percent)) - (tmr.Ticks), Long))
+                        Catch
+                        End Try
+                        LabelProgRemT.Text = Mid(ts.ToString, 1, 8)
+                        ' nbyte counts KB, so nbyte / 1024 is the MB copied so far.
+                        If tmr.TotalSeconds > 0.5 Then LabelProgRateFig.Text = Convert.ToInt32(nbyte / 1024 / tmr.TotalSeconds) & "MB/s"
+                    End If
                 End If
-            End If
-        Loop
-        Input.Close()
-        Output.Close()
+            Loop
+        Finally
+            Input.Close()
+            If Not Output Is Nothing Then Output.Close()
+        End Try
         Return True
     End Function
 

@@ -184,10 +184,9 @@ Partial Public Class M3
                         DemuxList.Video(intNewInc) = New DemuxStreamType
                         DemuxList.Video(intNewInc).stream = intTmp
                         Dim tagnames() As String
-                        ' Split keeps only the text between the first and second "=". With no
-                        ' TITLE= line the split yields one element, so index 1 throws and the
-                        ' Catch below ends the whole tag loop.
-                        tagnames = Split(taglinetitle, "=", , CompareMethod.Binary)
+                        ' Split keeps only the text between the first and second "=". The "="
+                        ' added gives a stream without a TITLE= line an empty name.
+                        tagnames = Split(taglinetitle & "=", "=", , CompareMethod.Binary)
                         DemuxList.Video(intNewInc).name = tagnames(1)
                         fswr.WriteLine("done assigning demuxlist.video stream properties")
                         fswr.Flush()
@@ -211,7 +210,7 @@ Partial Public Class M3
                         DemuxList.Audio(intNewInc).stream = intTmp
                         Dim tagnames() As String
                         ' Audio and subtitle names come from the LANGUAGE= line, not the title.
-                        tagnames = Split(taglinelangauge, "=", , CompareMethod.Binary)
+                        tagnames = Split(taglinelangauge & "=", "=", , CompareMethod.Binary)
                         DemuxList.Audio(intNewInc).name = tagnames(1)
                         fswr.WriteLine("done assigning demuxlist.audio stream properties")
                         fswr.Flush()
@@ -234,7 +233,7 @@ Partial Public Class M3
                         DemuxList.Subtitle(intNewInc) = New DemuxStreamType
                         DemuxList.Subtitle(intNewInc).stream = intTmp
                         Dim tagnames() As String
-                        tagnames = Split(taglinelangauge, "=", , CompareMethod.Binary)
+                        tagnames = Split(taglinelangauge & "=", "=", , CompareMethod.Binary)
                         DemuxList.Subtitle(intNewInc).name = tagnames(1)
                         fswr.WriteLine("done assigning demuxlist.subtitle stream properties")
                         fswr.Flush()
@@ -288,11 +287,11 @@ Partial Public Class M3
             flist = dinf.GetFiles(Files(n).strFileName & ".*")
             If Not flist Is Nothing Then
                 For fi = 0 To flist.Length - 1
-                    ' InStr matches a prefix anywhere in the name, so track 1 of "movie" also
-                    ' matches "movie.10.mp3"; the last matching file in the list wins.
-                    If InStr(flist(fi).Name, Files(n).strFileName & "." & Files(n).iDemuxVidTrack) <> 0 Then Files(n).strDemuxVidTrack = flist(fi).FullName
-                    If InStr(flist(fi).Name, Files(n).strFileName & "." & Files(n).iDemuxAudTrack) <> 0 Then Files(n).strDemuxAudTrack = flist(fi).FullName
-                    If InStr(flist(fi).Name, Files(n).strFileName & "." & Files(n).iDemuxSubTrack) <> 0 Then Files(n).strDemuxSubTrack = flist(fi).FullName
+                    ' The track number is matched with the dot after it, so track 1 of "movie"
+                    ' matches "movie.1.avi" and not "movie.10.mp3".
+                    If InStr(flist(fi).Name, Files(n).strFileName & "." & Files(n).iDemuxVidTrack & ".") <> 0 Then Files(n).strDemuxVidTrack = flist(fi).FullName
+                    If InStr(flist(fi).Name, Files(n).strFileName & "." & Files(n).iDemuxAudTrack & ".") <> 0 Then Files(n).strDemuxAudTrack = flist(fi).FullName
+                    If InStr(flist(fi).Name, Files(n).strFileName & "." & Files(n).iDemuxSubTrack & ".") <> 0 Then Files(n).strDemuxSubTrack = flist(fi).FullName
                 Next
             End If
             ' A String compared with Nothing is compared with "", so an empty path also means no

@@ -402,6 +402,7 @@ Partial Public Class M3
             End If
             iErr = iErr + 1
         Loop Until iErr > 16
+        If ComboVidACodec.SelectedIndex = 1 And TrackVidABitrate.Value > 96 Then TrackVidABitrate.Value = 96
         If ComboVidACodec.SelectedIndex = 2 And TrackVidABitrate.Value > 64 Then TrackVidABitrate.Value = 64
         TextBoxVidABitrate.Text = TrackVidABitrate.Value
     End Sub
@@ -477,6 +478,7 @@ Partial Public Class M3
             ' Codec index 2 is capped at 128 and index 3 at 64.
             If ComboMusicCodec.SelectedIndex = 2 And TrackMusicBitrate.Value > 128 Then TrackMusicBitrate.Value = 128
             If ComboMusicCodec.SelectedIndex = 3 And TrackMusicBitrate.Value > 64 Then TrackMusicBitrate.Value = 64
+            TextBoxMusicBitrate.Text = TrackMusicBitrate.Value
             UpdatePrefs()
         End If
     End Sub

@@ -52,6 +52,7 @@ Partial Public Class M3
         ' not reached that way.
         If ComboRecFormat.SelectedIndex = 0 Then OpenFileDialogRec.Filter = "Windows Media Center Recordings (*.dvr-ms) |*.dvr-ms"
         If ComboRecFormat.SelectedIndex = 1 Then OpenFileDialogRec.Filter = "MPEG Recordings (*.mpeg/*.mpg) |*.mpeg; *.mpg"
+        OpenFileDialogRec.FileName = ""
         OpenFileDialogRec.ShowDialog()  'Show open file dialog so user can pick the files to add.
         If OpenFileDialogRec.FileName <> Nothing Then  'Check to see if the filename is actually set. If it is, a file or function has been chosen.
             If OpenFileDialogRec.CheckFileExists Then  'Check to see if selected files actually exist.

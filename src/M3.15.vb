@@ -284,16 +284,17 @@ Partial Public Class M3
                         End Try
                     Next
                     ' This pass scans the whole report again from the top. The last Codec and Bit
-                    ' rate lines it meets are the ones kept as the audio values.
+                    ' rate lines it meets from the audio part on are the ones kept as the audio
+                    ' values; a file without audio keeps none.
                     For i As Integer = 0 To strTmp.GetLength(0) - 1 Step 1
                         Try
                             If InStr(strTmp(i), "Audio #0") <> 0 Then
                                 bHasAudio = True
                             End If
-                            If InStr(strTmp(i), "Codec                :") <> 0 Then
+                            If bHasAudio AndAlso InStr(strTmp(i), "Codec                :") <> 0 Then
                                 strSourceAudCodec = Mid(strTmp(i), 24)
                             End If
-                            If InStr(strTmp(i), "Bit rate             :") <> 0 Then
+                            If bHasAudio AndAlso InStr(strTmp(i), "Bit rate             :") <> 0 Then
                                 iSourceAudBitrate = Convert.ToInt32(Mid(strTmp(i).Remove(strTmp(i).Length - 5, 5), 24))
                             End If
                             If InStr(strTmp(i), "Sampling rate        :") <> 0 Then
@@ -363,8 +364,9 @@ Partial Public Class M3
         End Sub
 #End Region
         ''' <summary>
-        ''' mediainfo.txt is appended to here and not deleted, so Duration lines left from earlier
-        ''' runs are parsed too. The last one read sets iSourceLength.
+        ''' The Duration lines of the script's description set iSourceLength, the last one read
+        ''' winning. mediainfo.txt is deleted afterwards, as MediaInfo deletes it, so the next file's
+        ''' report does not begin with this one.
         ''' </summary>
         Public Sub DurationFromAVS()
             Dim MyProcess As New Process()
@@ -414,6 +416,9 @@ Partial Public Class M3
                     End Try
                 End If
             Next
+            If System.IO.File.Exists(Prefs.strTempPath + "\mediainfo.txt") Then
+                Kill(Prefs.strTempPath + "\mediainfo.txt")
+            End If
         End Sub
     End Class
 End Class

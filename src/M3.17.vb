@@ -88,7 +88,7 @@ Partial Public Class File
             If Files(n).bHasAudio = True Then
                 avsw.WriteLine("video = Mpeg2Source(""" & Files(n).Prefs.strTempPath & "\dvd\VTS_01.d2v"")")
 
-                If LCase(Mid$(DVD.strAudioFileName, DVD.strAudioFileName.Length - 3)) = ".wav" Or LCase(Mid$(DVD.strAudioFileName, DVD.strAudioFileName.Length - 3)) = ".lpcm" Then
+                If LCase(Mid$(DVD.strAudioFileName, DVD.strAudioFileName.Length - 3)) = ".wav" Or LCase(Mid$(DVD.strAudioFileName, DVD.strAudioFileName.Length - 4)) = ".lpcm" Then
                     avsw.WriteLine("audio = wavsource(""" & Files(n).DVD.strAudioFileName & """ )")
                 Else
                     ' When bAC3wav is set, the AC3 track has already been decoded to 2chac3.wav.
@@ -103,7 +103,7 @@ Partial Public Class File
                 avsw.WriteLine("Mpeg2Source(""" & Files(n).Prefs.strTempPath & "\dvd\VTS_01.d2v"")")
             End If
             If Files(n).Prefs.bNormal = True And Files(n).bHasAudio Then
-                avsw.WriteLine("normalize(audio)")
+                avsw.WriteLine("audio = normalize(audio)")
 
             End If
             ' This value is a height derived from the source width and aspect. Example: 720 /
@@ -115,7 +115,7 @@ Partial Public Class File
             If Files(n).bHasAudio Then
                 ' With audio, the named clips are resized and dubbed. Without audio, the resize
                 ' works on the implicit last clip.
-                avsw.WriteLine("BilinearResize(video," & Files(n).iSourceWidth & "," & WidthH & ")")
+                avsw.WriteLine("video = BilinearResize(video," & Files(n).iSourceWidth & "," & WidthH & ")")
                 avsw.WriteLine("audiodub(video, audio)")
             Else
                 avsw.WriteLine("BilinearResize(" & Files(n).iSourceWidth & "," & WidthH & ")")
@@ -277,7 +277,7 @@ Partial Public Class File
                     avsw.WriteLine("LoadPlugin(""" & Homedir & "\Plugins\DGDecode.dll"")")
                     avsw.WriteLine("LoadPlugin(""" & Homedir & "\Plugins\NicAudio.dll"")")
                     avsw.WriteLine("video = Mpeg2Source(""" & Files(n).Prefs.strTempPath & "\tempmpg.d2v"")")
-                    If InStr(strSourceAudCodec, "pcm") Then
+                    If InStr(LCase(strSourceAudCodec), "pcm") Then
                         avsw.WriteLine("audio = wavSource(""" & Files(n).Prefs.strTempPath & "\tempmpg.mpa"")")
                     Else
                         avsw.WriteLine("audio = nicMPASource(""" & Files(n).Prefs.strTempPath & "\tempmpg.mpa"", 2)")

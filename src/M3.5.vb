@@ -293,13 +293,14 @@ Partial Public Class M3
         loadprofiles(Userdir & "\Profiles")
 
         ComboProfiles.Items.Clear()
+        If profiles Is Nothing Then Exit Sub
         For a As Integer = 0 To profiles.Length - 1
             ComboProfiles.Items.Add(profiles(a).strName)
         Next
         ' The earlier selection is restored by position, not by name, and only after preferences
         ' are set up. If profile files were added or removed, the same index can point at a
-        ' different profile.
-        If bPrefsInit = True Then
+        ' different profile, or past the list's end, where nothing is selected.
+        If bPrefsInit = True AndAlso index < ComboProfiles.Items.Count Then
             ComboProfiles.SelectedIndex = index
         End If
 
@@ -311,8 +312,8 @@ Partial Public Class M3
     ''' </summary>
     Sub UpdatePrefs()
         Dim tempPrefs As New Preferences
-        ' If any conversion fails, filling stops at that field. The fields after it keep their New
-        ' Preferences values, and tempPrefs is still applied below.
+        ' If any conversion fails, such as an empty or non-numeric field, nothing is applied and
+        ' the preferences stay as they were.
         Try
 
             tempPrefs.strOutPath = TextBoxDest.Text
@@ -379,9 +380,9 @@ Partial Public Class M3
             End If
             ' Widescreen mode 3 derives the height from the one selected file's source aspect. For
             ' example, width 640 with aspect 1.7778 gives 360. With zero or several files
-            ' selected, the sub-profile height is kept.
+            ' selected, or a file without a picture, the sub-profile height is kept.
             If tempPrefs.iWidescreen = 3 Then
-                If (ListBoxFiles.SelectedIndices.Count = 1 And ListBoxFiles.SelectedIndex > -1) Then
+                If (ListBoxFiles.SelectedIndices.Count = 1 And ListBoxFiles.SelectedIndex > -1) AndAlso Files(ListBoxFiles.SelectedIndex).fSourceAspect > 0 Then
                     tempPrefs.iVideoResY = CInt(tempPrefs.iVideoResX / Files(ListBoxFiles.SelectedIndex).fSourceAspect)
                 End If
             End If
@@ -417,7 +418,7 @@ Partial Public Class M3
             tempPrefs.strDVRMStoolPath = PrefsAll.strDVRMStoolPath
             tempPrefs.bDRC = CheckBoxDRC.Checked
         Catch
-
+            Exit Sub
         End Try
 
         ' With no selection, the new set becomes the global one. Files and ListBoxFiles items are

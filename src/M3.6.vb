@@ -94,8 +94,8 @@ Partial Public Class M3
                     ' Widescreen mode 3 is "Maintain existing aspect ratio", the fourth item
                     ' filled by InitialiseUI. The height follows from the width and the source
                     ' aspect, e.g. 320 / 1.3333 = 240. With no file selected there is no source to
-                    ' measure, so "?" is shown.
-                    TextVidResY.Text = CInt(pPrefs.iVideoResX / Files(index).fSourceAspect)
+                    ' measure, so "?" is shown; a file without a picture keeps the height above.
+                    If Files(index).fSourceAspect > 0 Then TextVidResY.Text = CInt(pPrefs.iVideoResX / Files(index).fSourceAspect)
                 End If
             End If
             TrackVidSharpen.Value = pPrefs.iVidSharpen
@@ -279,6 +279,7 @@ Partial Public Class M3
                 oDebug.WriteLine("CPU0 MHz: " & cpuMHz)
             Catch
             End Try
+            key.Close()
         End If
 
         key = _
@@ -292,6 +293,7 @@ Partial Public Class M3
                 oDebug.WriteLine("CPU1 MHz: " & cpuMHz)
             Catch
             End Try
+            key.Close()
         End If
 
         key = _
@@ -305,6 +307,7 @@ Partial Public Class M3
                 oDebug.WriteLine("CPU2 MHz: " & cpuMHz)
             Catch
             End Try
+            key.Close()
         End If
 
         key = _
@@ -318,6 +321,7 @@ Partial Public Class M3
                 oDebug.WriteLine("CPU3 MHz: " & cpuMHz)
             Catch
             End Try
+            key.Close()
         End If
         ' If the log could not be opened above, every write fails inside its own Try, so start-up
         ' continues without a log.
@@ -362,9 +366,8 @@ Partial Public Class M3
         ' ReadAllLines throws if mp4info.txt was not written. Nothing here catches it, so it
         ' reaches the caller.
         mp4Info = IO.File.ReadAllLines(Files(n).Prefs.strTempPath & "\mp4info.txt")
-        ' The upper bound of Length - 2 leaves out the file's last line. An empty file runs no
-        ' iterations.
-        For mp4 As Integer = 0 To mp4Info.GetLength(0) - 2
+        ' Every line of the file is logged. An empty file runs no iterations.
+        For mp4 As Integer = 0 To mp4Info.GetLength(0) - 1
             'For bug tracking, list each line of video info to log file
             oDebug.WriteLine(mp4Info(mp4))
         Next

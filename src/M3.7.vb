@@ -50,8 +50,11 @@ Partial Public Class M3
                     RmDir(Path.GetTempPath & "\win32")
                 Catch
                 End Try
+                ' Asked again only after an install was tried, with that zip gone; declined or
+                ' cancelled, M3 goes on without the encoder.
+                Kill(Path.GetTempPath & "\neroaacenc.zip")
+                CheckNero()
             End If
-            CheckNero()
         Else
             bNero = True
         End If
@@ -62,11 +65,14 @@ Partial Public Class M3
         Try
             objCheck.DownloadFile("http://updates.example/w900i/m3-version.txt", Path.GetTempPath & "\m3-version.txt")
         Catch
+            objCheck.Dispose()
             Exit Sub
         End Try
+        objCheck.Dispose()
         Dim versionLines() As String
         versionLines = IO.File.ReadAllLines(Path.GetTempPath & "\m3-version.txt")
-        If CInt(Trim(versionLines(0))) > version Then
+        ' Only a web address is offered: it is downloaded, or opened in the browser.
+        If CInt(Trim(versionLines(0))) > version AndAlso (LCase(versionLines(1)).StartsWith("http://") Or LCase(versionLines(1)).StartsWith("https://")) Then
             Dim answer As Microsoft.VisualBasic.MsgBoxResult = MsgBox("A new version of M3 is available, would you like to upgrade now?", MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.SystemModal, "M³ Updater")
             If answer = MsgBoxResult.Yes Then
                 If MsgBox("would you like M3 to download this update automatically?" & vbCrLf & vbCrLf & _
@@ -77,7 +83,7 @@ Partial Public Class M3
                     Invoke(New MethodInvoker(AddressOf dl.ShowDialog))
                     dl.Dispose()
                     objCheck.Dispose()
-                    Process.Start(strDLfile)
+                    If IO.File.Exists(strDLfile) Then Process.Start(strDLfile)
                 Else
                     Process.Start(versionLines(1))
                 End If
@@ -99,6 +105,7 @@ Partial Public Class M3
                 If IO.File.Exists(test) Then yup = True
             Catch
             End Try
+            key.Close()
         End If
         key = Registry.LocalMachine.OpenSubKey("Software\QTAlternative")
         If Not key Is Nothing Then
@@ -109,6 +116,7 @@ Partial Public Class M3
                 If IO.File.Exists(test) Then yup = True
             Catch
             End Try
+            key.Close()
         End If
 
         If Not yup Then
@@ -141,6 +149,7 @@ Partial Public Class M3
                 If IO.File.Exists(test & "\DVRMStoMPEG.exe") Then PrefsAll.strDVRMStoolPath = test
             Catch
             End Try
+            key.Close()
         End If
     End Sub
     Sub CheckVobRun()

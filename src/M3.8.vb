@@ -177,7 +177,7 @@ Partial Public Class M3
                         If Files(n).iTrackNumber > 0 Then
                             strMP3name = strMP3name & Files(n).iTrackNumber & " - "
                         End If
-                        strMP3name = strMP3name & Files(n).strTitle & ".mp3"
+                        strMP3name = FileNameArg(strMP3name & Files(n).strTitle) & ".mp3"
                         FileCopy( _
                             Files(n).Prefs.strTempPath & "\temp.mp3", _
                             Files(n).Prefs.strOutPath & "\" & strMP3name)
@@ -357,7 +357,7 @@ Partial Public Class M3
                         If Files(n).iTrackNumber > 0 Then
                             strM4Aname = strM4Aname & Files(n).iTrackNumber & " - "
                         End If
-                        strM4Aname = strM4Aname & Files(n).strTitle & ".m4a"
+                        strM4Aname = FileNameArg(strM4Aname & Files(n).strTitle) & ".m4a"
                         FileCopy( _
                             Files(n).Prefs.strTempPath & "\temp.m4a", _
                             Files(n).Prefs.strOutPath & "\" & strM4Aname)
@@ -488,7 +488,7 @@ Partial Public Class M3
                         If Files(n).iTrackNumber > 0 Then
                             strMP3name = strMP3name & Files(n).iTrackNumber & " - "
                         End If
-                        strMP3name = strMP3name & Files(n).strTitle & ".mp3"
+                        strMP3name = FileNameArg(strMP3name & Files(n).strTitle) & ".mp3"
                         FileCopy( _
                             Files(n).Prefs.strTempPath & "\temp.mp3", _
                             Files(n).Prefs.strOutPath & "\" & strMP3name)
@@ -676,7 +676,7 @@ Partial Public Class M3
                         If Files(n).iTrackNumber > 0 Then
                             strM4Aname = strM4Aname & Files(n).iTrackNumber & " - "
                         End If
-                        strM4Aname = strM4Aname & Files(n).strTitle & ".m4a"
+                        strM4Aname = FileNameArg(strM4Aname & Files(n).strTitle) & ".m4a"
                         FileCopier( _
                             Files(n).Prefs.strTempPath & "\temp.m4a", _
                             Files(n).Prefs.strOutPath & "\" & strM4Aname)
@@ -711,6 +711,17 @@ Partial Public Class M3
         sb.Append("\"c, iSlashes * 2)
         sb.Append(""""c)
         Return sb.ToString()
+    End Function
+
+    ''' <summary>
+    ''' A name made from tags, with the characters Windows allows in no file name (path separators
+    ''' among them) made dashes, so the file stays in the output folder.
+    ''' </summary>
+    Private Shared Function FileNameArg(ByVal sValue As String) As String
+        For Each c As Char In "\/:*?""<>|"
+            sValue = sValue.Replace(c, "-"c)
+        Next
+        Return sValue
     End Function
 
     Private Shared Function CmdArg(ByVal sValue As String) As String

@@ -26,6 +26,9 @@ Partial Public Class M3
         If System.IO.File.Exists(Files(n).Prefs.strTempPath & "\tempmpg.d2v") = True Then Kill(Files(n).Prefs.strTempPath & "\tempmpg.d2v")
         If System.IO.File.Exists(Files(n).Prefs.strTempPath & "\tempmpg.mpa") = True Then Kill(Files(n).Prefs.strTempPath & "\tempmpg.mpa")
         If System.IO.File.Exists(Files(n).Prefs.strTempPath & "\tempmpg.ac3") = True Then Kill(Files(n).Prefs.strTempPath & "\tempmpg.ac3")
+        For Each strPart As String In Directory.GetFiles(Files(n).Prefs.strTempPath, "tempout_0*.mp4")
+            Kill(strPart)
+        Next
         oDebug.WriteLine(sFilein)
         oDebug.WriteLine()
         oDebug.Flush()
@@ -83,13 +86,14 @@ Partial Public Class M3
                     If Directory.Exists(Files(n).Prefs.strTempPath & "\trans") = False Then Directory.CreateDirectory(Files(n).Prefs.strTempPath & "\trans")
                     FileCopy(Files(n).strSourceFile, Files(n).Prefs.strTempPath & "\trans\" & Files(n).strFileName)
                     Shell("bin\asfchop """ & Files(n).Prefs.strTempPath & "\trans\" & Files(n).strFileName & """", AppWinStyle.Hide, True)
+                    Files(n).strSourceFile = Files(n).Prefs.strTempPath & "\trans\" & Files(n).strFileName
+                    Files(n).bInfoGenerated = False
+                    Files(n).MediaInfo()
+                    Files(n).WriteAVS(False)
+                    DebugAVS()
                 Catch ex As Exception
+                    oDebug.WriteLine("asfchop fix failed, the source is used as it is: " & ex.ToString)
                 End Try
-                Files(n).strSourceFile = Files(n).Prefs.strTempPath & "\trans\" & Files(n).strFileName
-                Files(n).bInfoGenerated = False
-                Files(n).MediaInfo()
-                Files(n).WriteAVS(False)
-                DebugAVS()
             End If
         End If
 
@@ -327,7 +331,7 @@ skipmpg:
             Try
                 Dim finfo As New System.IO.FileInfo(Files(n).Prefs.strTempPath & "\temp.h264")
                 ' Output under 10000 bytes counts as a failed encode, the same as no file at all.
-                If Not System.IO.File.Exists(Files(n).Prefs.strTempPath & "\temp.h264") Or finfo.Length < 10000 Then
+                If Not System.IO.File.Exists(Files(n).Prefs.strTempPath & "\temp.h264") OrElse finfo.Length < 10000 Then
                     oDebug.WriteLine("there's still no video output, skipping file!")
                     bDebugOutput = True
                     ProcessRunner("bin\x264.exe", strParam)
@@ -589,7 +593,7 @@ skipmpg:
                 If System.IO.File.Exists("tempout.mp4.aac") Then
                     Kill("tempout.mp4.aac")
                 End If
-            Else
+            ElseIf Files(n).Prefs.iVideoSplit > 0 Then
                 Dim iOutputFiles As Integer
                 ' This is an upper bound on the split parts, and parts that don't exist are
                 ' skipped. CInt rounds, so the +1 covers a rounded-down remainder. Example: 3000 s
@@ -692,10 +696,12 @@ skipmpg:
             LabelCurProc.Text = "Copying video to destination folder..."
             Try
                 FileCopier(Files(n).Prefs.strTempPath & "\tempout.mp4", Files(n).Prefs.strOutPath & "\" & Files(n).strOutFile & ".mp4")
+                ' The converted file is deleted only once it is copied; after a failed copy it
+                ' stays in the temp folder until the next conversion.
+                Kill(Files(n).Prefs.strTempPath & "\tempout.mp4")
             Catch ex As Exception
                 MsgBox("You ran out of disk space in your output folder! Delete some files and/or empty the Recycle Bin for that drive.", MsgBoxStyle.Critical)
             End Try
-            Kill(Files(n).Prefs.strTempPath & "\tempout.mp4")
         Else
             'if no mp4 exists, then look for a split mp4
             If System.IO.File.Exists(Files(n).Prefs.strTempPath & "\tempout_001.mp4") Then

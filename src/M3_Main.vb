@@ -47,17 +47,18 @@ Partial Public Class M3
             Dim i As Integer
             Dim intFirst As Integer
 
-            ' Same single or multi-selection rule as the album. The text is converted with CInt.
+            ' Same single or multi-selection rule as the album. The text is read with Val, so an
+            ' empty or non-numeric field gives 0, no track number.
             If ListBoxFiles.SelectedIndices.Count < 2 Then
                 i = ListBoxFiles.SelectedIndex
-                Files(i).iTrackNumber = CInt(TextMusicTrack.Text)
+                Files(i).iTrackNumber = CInt(Val(TextMusicTrack.Text))
             End If
 
             If ListBoxFiles.SelectedIndices.Count > 1 Then
 
                 For i = 0 To ListBoxFiles.SelectedIndices.Count - 1
                     intFirst = ListBoxFiles.SelectedIndices.Item(i)
-                    Files(intFirst).iTrackNumber = CInt(TextMusicTrack.Text)
+                    Files(intFirst).iTrackNumber = CInt(Val(TextMusicTrack.Text))
                 Next
 
             End If
@@ -90,7 +91,8 @@ Partial Public Class M3
                     And Files(ListBoxFiles.SelectedIndex).bHasVideo Then
 
                 ButtonPreview.Enabled = True
-
+            Else
+                ButtonPreview.Enabled = False
             End If
 
             'Subs
@@ -333,7 +335,7 @@ Partial Public Class M3
 
     Private Sub RadioAAC_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RadioAAC.MouseUp
 
-        ComboMusicCodec.SelectedIndex = 0
+        ComboMusicCodec.SelectedIndex = 1
 
     End Sub
 

@@ -28,6 +28,20 @@ Public Class ConvertRulesTests
     End Sub
 
     <Fact>
+    Public Sub LengthFromTheScriptLeavesNoReportBehind()
+        ' The next file read through ffmpeg's description is described by its own report.
+        Dim form As M3.M3 = NewForm()
+        Dim f As M3.M3.File = Queued(form, MakeMedia("xvid-mp3.avi", 8, "-c:v mpeg4 -vtag XVID -b:v 800k -c:a libmp3lame -b:a 128k"))
+        Script(f)
+        RunFor(60, AddressOf f.DurationFromAVS)
+        Assert.Equal(8, f.iSourceLength)
+        AddFiles(form, MakeMedia("small.mpg", 4, "-s 320x240 -c:v mpeg2video -c:a mp2 -ar 48000"))
+        Dim g As M3.M3.File = CType(GetShared("Files"), M3.M3.File())(1)
+        RunFor(60, AddressOf g.MediaInfo)
+        Assert.Equal({4, 320, 240}, {g.iSourceLength, g.iSourceWidth, g.iSourceHeight})
+    End Sub
+
+    <Fact>
     Public Sub CropsMakeWideSourcesFourByThree()
         Dim f As New M3.M3.File("DVD")
         f.iSourceWidth = 720 : f.iSourceHeight = 480

@@ -51,6 +51,9 @@ Public Class DvdTests
         Dim log As String = File.ReadAllText(CStr(GetShared("Userdir")) & "lastrun.log")
         Assert.Contains("-TN=81", log)
         Assert.Contains("RunVobSub.exe", log)
+        ' The title's audio is normalised and its picture resized to its aspect before they are dubbed.
+        Assert.Contains("audio = normalize(audio)", log)
+        Assert.Contains("video = BilinearResize(video,720,404)", log)
         ' The German subtitle (the bar at the top) is burned in, not the English one (at the bottom).
         Dim frame As String = Path.Combine(form.TextBoxDest.Text, "DISC - Title 1.mp4")
         Assert.True(Brightness(frame, "0") > Brightness(frame, "ih*3/4") + 10, "the German subtitle is shown, the English one not")

@@ -23,6 +23,23 @@ Public Class MusicTests
     End Sub
 
     <Fact>
+    Public Sub TagsThatAreNoFileNameNameAFileInTheOutputFolder()
+        ' A slash and a question mark in the tags become dashes; the track number the user
+        ' cleared is left out of the name.
+        Dim form As M3.M3 = NewForm()
+        AddFiles(form, MakeTone("slash.mp3", "-c:a libmp3lame -metadata artist=AC/DC -metadata title=Why? -metadata track=3"))
+        form.CheckMusicRename.Checked = True
+        form.UpdatePrefs()
+        CType(GetShared("PrefsAll"), M3.M3.Preferences).iMusicCodec = 0
+        RunFor(60, Sub() form.ListBoxFiles.SelectedIndex = 0)
+        form.TextMusicTrack.Text = ""
+        RunFor(10, Sub() Click(form, "TextMusicTrack_Leave"))
+        form.ListBoxFiles.SelectedIndex = -1
+        RunFor(120, AddressOf form.StartProcessing)
+        Assert.Equal({"AC-DC - Why-.mp3"}, Directory.GetFiles(form.TextBoxDest.Text).Select(Function(f) Path.GetFileName(f)).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub BitrateChoosesTheEncoderQuality()
         ' Codec 0 is MP3 (lame), 1 LC-AAC, 2 HE-AAC (Nero); then VBR (0) or CBR (1), bitrate.
         Dim cases(,) As Object = {{0, 0, 128, "-V 5 --vbr-new"}, {0, 1, 160, "--cbr -b 160"}, {1, 0, 96, "-q 0.35 -ignorelength"}, {2, 1, 64, "-cbr 64000 -he"}}

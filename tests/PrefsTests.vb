@@ -24,6 +24,22 @@ Public Class PrefsTests
     End Sub
 
     <Fact>
+    Public Sub OddInputLeavesThePreferencesAsTheyWere()
+        ' Keeping the aspect of a file without a picture keeps the profile's height.
+        Dim form As M3.M3 = NewForm()
+        AddFiles(form, MakeTone("plain.wav", ""))
+        form.ComboAdvVidWide.SelectedIndex = 3
+        form.UpdatePrefs()
+        RunFor(60, Sub() form.ListBoxFiles.SelectedIndex = 0)
+        ' An emptied field applies nothing.
+        RunFor(60, Sub() form.ListBoxFiles.SelectedIndex = -1)
+        Dim before As Object = GetShared("PrefsAll")
+        form.TextSplitTime.Text = ""
+        form.UpdatePrefs()
+        Assert.Same(before, GetShared("PrefsAll"))
+    End Sub
+
+    <Fact>
     Public Sub RestoredPhoneIsTheOneUsed()
         Dim form As M3.M3 = NewForm()
         SelectProfile(form, "Phone VGA 640x480")

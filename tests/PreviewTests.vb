@@ -39,4 +39,17 @@ Public Class PreviewTests
             Assert.True(t.Join(2000), worker & " ends with the dialog")
         Next
     End Sub
+
+    <Fact>
+    Public Sub PreviewIsOfferedForVideoOnly()
+        Dim form As M3.M3 = NewForm()
+        AddFiles(form, MakeMedia("xvid-mp3.avi", 8, "-c:v mpeg4 -vtag XVID -b:v 800k -c:a libmp3lame -b:a 128k"), MakeTone("plain.wav", ""))
+        RunFor(60, Sub() form.ListBoxFiles.SelectedIndex = 0)
+        Assert.True(form.ButtonPreview.Enabled)
+        ' A click on the music file selects it in place of the video in one step, as a list with
+        ' single selection changes it.
+        form.ListBoxFiles.SelectionMode = SelectionMode.One
+        RunFor(60, Sub() form.ListBoxFiles.SelectedIndex = 1)
+        Assert.False(form.ButtonPreview.Enabled)
+    End Sub
 End Class

@@ -25,4 +25,16 @@ Public Class ProfileTests
         Assert.Equal({True, False, False, False, False, True}, {q.bXvid, q.bX264, q.bMp3, q.bLcaac, q.bHeaac, q.bHeaac2})
         Assert.Equal({700, 24, 320, 25, 48, 1, 10, 1, 2, 64}, {q.cXvid.iMaxbit, q.cX264.iMaxfps, q.cVidHQ.iResx, q.cVidHF.iFps, q.cVidSS.iAbit, q.bXvidsmooth, q.iSplit, q.bMuxer, q.cMusST.iCod, q.cMusSS.iBit})
     End Sub
+
+    <Fact>
+    Public Sub ListReloadsAfterTheChosenProfileIsGone()
+        Dim form As M3.M3 = NewForm()
+        Dim mine As String = CStr(GetShared("Userdir")) & "Profiles\Mine.m3p"
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Profiles", "Phone VGA 640x480.m3p"), mine)
+        RunFor(60, AddressOf form.PopulateProfiles)
+        SelectProfile(form, "Mine")
+        File.Delete(mine)
+        RunFor(60, AddressOf form.PopulateProfiles)
+        Assert.DoesNotContain("Mine", form.ComboProfiles.Items.Cast(Of String)())
+    End Sub
 End Class

@@ -103,24 +103,56 @@ Public Class StartTests
                 ' As http_proxy leads M3's requests under the start script.
                 Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:8933")
                 AnswerDialog(Of M3.DialogNero)(Sub(d) ClickLink(d, "NeroDigitalAudio.zip"))
-                ' The question is a message box titled M3, in the middle of the screen; Return
-                ' answers Yes.
-                Dim yes As New Threading.Thread(Sub()
-                                                    If WaitForWindow("M3", Diagnostics.Process.GetCurrentProcess()).Split(CChar(vbLf)).Contains("M3") Then Run("xdotool", "mousemove 640 512 key Return")
-                                                End Sub)
-                yes.IsBackground = True
-                yes.Start()
-                Dim form As New M3.M3
-                RunFor(60, Sub()
-                               form.createUserDirs()
-                               form.CheckNero()
-                           End Sub)
+                CheckNeroAnsweringYes()
                 Assert.True(File.Exists(Path.Combine(dir, "Nero", "neroAacEnc.exe")))
             Finally
                 Net.WebRequest.DefaultWebProxy = proxy
                 server.Kill()
             End Try
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Yes to the install with Nero's page out of reach: DialogNero can be closed, and the start
+    ''' goes on without the encoder instead of asking again.
+    ''' </summary>
+    <Fact>
+    Public Sub NeroPageOutOfReachLetsTheStartGoOn()
+        Dim dir As String = NewUserdir()
+        SetShared("Homedir", AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c))
+        Dim proxy As Net.IWebProxy = Net.WebRequest.DefaultWebProxy
+        Dim closable As Boolean
+        Try
+            Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:8939")
+            AnswerDialog(Of M3.DialogNero)(Sub(d)
+                                               For i As Integer = 1 To 100
+                                                   OnUI(d, Sub() closable = d.ControlBox)
+                                                   If closable Then Exit For
+                                                   Threading.Thread.Sleep(100)
+                                               Next
+                                               OnUI(d, Sub() d.Close())
+                                           End Sub)
+            CheckNeroAnsweringYes()
+        Finally
+            Net.WebRequest.DefaultWebProxy = proxy
+        End Try
+        Assert.True(closable, "the dialog gets its close button")
+        Assert.False(File.Exists(Path.Combine(dir, "Nero", "neroAacEnc.exe")))
+    End Sub
+
+    ''' <summary>The first start's encoder check, answering Yes to its question.</summary>
+    Private Shared Sub CheckNeroAnsweringYes()
+        ' The question is a message box titled M3, in the middle of the screen; Return answers Yes.
+        Dim yes As New Threading.Thread(Sub()
+                                            If WaitForWindow("M3", Diagnostics.Process.GetCurrentProcess()).Split(CChar(vbLf)).Contains("M3") Then Run("xdotool", "mousemove 640 512 key Return")
+                                        End Sub)
+        yes.IsBackground = True
+        yes.Start()
+        Dim form As New M3.M3
+        RunFor(60, Sub()
+                       form.createUserDirs()
+                       form.CheckNero()
+                   End Sub)
     End Sub
 
     ''' <summary>
