@@ -40,6 +40,17 @@ Public Class PrefsTests
     End Sub
 
     <Fact>
+    Public Sub TypedAudioBitrateKeepsTheCodecCap()
+        ' HE-AAC (codec 1) goes to 96 kbps at most, as the slider keeps it.
+        Dim form As M3.M3 = NewForm()
+        form.ComboVidACodec.SelectedIndex = 1
+        form.TextBoxVidABitrate.Text = "128"
+        Click(form, "TextBoxVidABitrate_Leave")
+        Assert.Equal({96, 1}, {form.TrackVidABitrate.Value, form.ComboVidACodec.SelectedIndex})
+        Assert.Equal("96", form.TextBoxVidABitrate.Text)
+    End Sub
+
+    <Fact>
     Public Sub RestoredPhoneIsTheOneUsed()
         Dim form As M3.M3 = NewForm()
         SelectProfile(form, "Phone VGA 640x480")
