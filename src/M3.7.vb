@@ -65,10 +65,10 @@ Partial Public Class M3
         Try
             objCheck.DownloadFile("http://updates.example/w900i/m3-version.txt", Path.GetTempPath & "\m3-version.txt")
         Catch
-            objCheck.Dispose()
             Exit Sub
+        Finally
+            objCheck.Dispose()
         End Try
-        objCheck.Dispose()
         Dim versionLines() As String
         versionLines = IO.File.ReadAllLines(Path.GetTempPath & "\m3-version.txt")
         ' Only a web address is offered: it is downloaded, or opened in the browser.
@@ -82,7 +82,6 @@ Partial Public Class M3
                     Dim dl As New DialogDL
                     Invoke(New MethodInvoker(AddressOf dl.ShowDialog))
                     dl.Dispose()
-                    objCheck.Dispose()
                     If IO.File.Exists(strDLfile) Then Process.Start(strDLfile)
                 Else
                     Process.Start(versionLines(1))
