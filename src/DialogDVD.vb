@@ -73,7 +73,7 @@ Public Class DialogDVD
             ' Video attributes: TV system (0 NTSC, 1 PAL), aspect (3 = 16:9) and resolution.
             Dim bPAL As Boolean = ((ifo(&H200) >> 4) And 3) = 1
             If bPAL Then title.fFps = 25 Else title.fFps = 29.97
-            If ((ifo(&H200) >> 2) And 3) = 3 Then title.fASpect = 16 / 9 Else title.fASpect = 4 / 3
+            If ((ifo(&H200) >> 2) And 3) = 3 Then title.fAspect = 16 / 9 Else title.fAspect = 4 / 3
             If bPAL Then title.iResY = 576 Else title.iResY = 480
             Dim iResolution As Integer = (ifo(&H201) >> 3) And 7
             title.iResX = Choose(iResolution + 1, 720, 704, 352, 352)
@@ -99,7 +99,7 @@ Public Class DialogDVD
                 Dim control As Integer = BigEndian(ifo, p + &H1C + 4 * s, 4)
                 If (control And &H80000000) = 0 Then Continue For
                 ' The stream number is given for 4:3 (bits 24-28) and, on a 16:9 title, for wide (bits 16-20).
-                subs.Add(New String() {CStr((control >> If(title.fASpect > 1.5, 16, 24)) And &H1F), System.Text.Encoding.ASCII.GetString(ifo, &H256 + 6 * s + 2, 2).Trim(Chr(0), " "c)})
+                subs.Add(New String() {CStr((control >> If(title.fAspect > 1.5, 16, 24)) And &H1F), System.Text.Encoding.ASCII.GetString(ifo, &H256 + 6 * s + 2, 2).Trim(Chr(0), " "c)})
             Next
             ' The title set's VOB files, and the video bitrate they give over the playing time.
             Dim lVobBytes As Long = 0

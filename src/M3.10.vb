@@ -246,15 +246,15 @@ Partial Public Class M3
                 ProgressProcess.Maximum = 100
                 If outstring.StartsWith("Frame#") Then
 
-                    Dim totalfra3mes As Integer
+                    Dim totalframes As Integer
                     ' Fixed-width fields: the current frame is in columns 7 to 12 and the total in
                     ' columns 14 to 19.
-                    totalfra3mes = Trim(Mid(outstring, 14, 6))
+                    totalframes = Trim(Mid(outstring, 14, 6))
                     Dim CurFrame As Integer
                     CurFrame = Trim(Mid(outstring, 7, 6))
                     Dim cpercentdone As Double
                     Dim percentdone As Integer
-                    cpercentdone = (CurFrame / totalfra3mes) * 100
+                    cpercentdone = (CurFrame / totalframes) * 100
                     percentdone = cpercentdone
                     LabelPercent.Text = CType(percentdone, String) + "%"
                     If percentdone < 101 Then ProgressProcess.Value = percentdone

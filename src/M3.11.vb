@@ -380,7 +380,7 @@ Partial Public Class M3
                     Files(nfiles).bHasVideo = True
                     If Files(nfiles).DVD.strAudioStream <> "" Then Files(nfiles).bHasAudio = True
                     Files(nfiles).fSourceFps = Files(nfiles).DVD.fFps
-                    Files(nfiles).fSourceAspect = Files(nfiles).DVD.fASpect
+                    Files(nfiles).fSourceAspect = Files(nfiles).DVD.fAspect
                     Files(nfiles).strSourceFile = Files(nfiles).DVD.StrName
                     Files(nfiles).strOutFile = Files(nfiles).DVD.StrName
                     Files(nfiles).iSourceLength = Files(nfiles).DVD.Length
@@ -587,13 +587,13 @@ Partial Public Class M3
         With FolderBrowserDialog1
             .Description = "Browse to the DVRMSToolbox root folder"
         End With
-        Dim sMoo As String
+        Dim sPath As String
         If FolderBrowserDialog1.ShowDialog = DialogResult.OK Then
-            sMoo = FolderBrowserDialog1.SelectedPath
+            sPath = FolderBrowserDialog1.SelectedPath
             ' Only DVRMSToolbox.exe is checked here, while DVRMSCutComms later runs
             ' DVRMStoMPEG.exe from this folder.
-            If IO.File.Exists(sMoo & "\DVRMSToolbox.exe") Then
-                PrefsAll.strDVRMStoolPath = sMoo
+            If IO.File.Exists(sPath & "\DVRMSToolbox.exe") Then
+                PrefsAll.strDVRMStoolPath = sPath
                 UpdatePrefs()
             Else
                 MsgBox("It would appear you selected the wrong directory, there is no DVRMSToolbox.exe in that folder.", MsgBoxStyle.Exclamation, "DVRMSToolbox.exe Not Found")

@@ -6,17 +6,17 @@ Partial Public Class M3
     Sub ComputeFrameTrim()
         Try
             If ListBoxFiles.SelectedIndex > -1 Then
-                Dim Fiindex As Integer
-                Fiindex = ListBoxFiles.SelectedIndex
+                Dim iFile As Integer
+                iFile = ListBoxFiles.SelectedIndex
                 ' A zero length means the length is unknown, so the controls are left as they are.
-                If Files(Fiindex).iSourceLength = 0 Then Exit Sub
+                If Files(iFile).iSourceLength = 0 Then Exit Sub
                 Dim hrs, mins, secs As Integer
                 ' Example: 3725 seconds gives secs 5, mins (3720 / 60) Mod 60 = 2, hrs (3725 - 5 -
                 ' 120) / 3600 = 1. The last division is exact because secs and mins were removed
                 ' first.
-                secs = Files(Fiindex).iSourceLength Mod 60
-                mins = CInt((Files(Fiindex).iSourceLength - secs) / 60) Mod 60
-                hrs = ((Files(Fiindex).iSourceLength - secs - (mins * 60)) / 60) / 60
+                secs = Files(iFile).iSourceLength Mod 60
+                mins = CInt((Files(iFile).iSourceLength - secs) / 60) Mod 60
+                hrs = ((Files(iFile).iSourceLength - secs - (mins * 60)) / 60) / 60
                 ' Hours are clamped to the length before start is held to end, so start can never
                 ' exceed the clamped end.
                 If NumericRstartH.Value > hrs Then NumericRstartH.Value = hrs
@@ -33,14 +33,14 @@ Partial Public Class M3
                 If NumericREndM.Enabled Then
                     ' Only hours and minutes go into TrimStart/TrimEnd (1 h 2 m = 3720); seconds
                     ' are kept only in iStartS/iEndS.
-                    Files(Fiindex).TrimVid.TrimStart = CInt(NumericRstartH.Value * 60 * 60 + NumericRStartM.Value * 60)
-                    Files(Fiindex).TrimVid.TrimEnd = CInt(NumericREndH.Value * 60 * 60 + NumericREndM.Value * 60)
-                    Files(Fiindex).TrimVid.iStartH = CInt(NumericRstartH.Value)
-                    Files(Fiindex).TrimVid.iStartM = CInt(NumericRStartM.Value)
-                    Files(Fiindex).TrimVid.iStartS = CInt(NumericRStartS.Value)
-                    Files(Fiindex).TrimVid.iEndH = CInt(NumericREndH.Value)
-                    Files(Fiindex).TrimVid.iEndM = CInt(NumericREndM.Value)
-                    Files(Fiindex).TrimVid.iEndS = CInt(NumericREndS.Value)
+                    Files(iFile).TrimVid.TrimStart = CInt(NumericRstartH.Value * 60 * 60 + NumericRStartM.Value * 60)
+                    Files(iFile).TrimVid.TrimEnd = CInt(NumericREndH.Value * 60 * 60 + NumericREndM.Value * 60)
+                    Files(iFile).TrimVid.iStartH = CInt(NumericRstartH.Value)
+                    Files(iFile).TrimVid.iStartM = CInt(NumericRStartM.Value)
+                    Files(iFile).TrimVid.iStartS = CInt(NumericRStartS.Value)
+                    Files(iFile).TrimVid.iEndH = CInt(NumericREndH.Value)
+                    Files(iFile).TrimVid.iEndM = CInt(NumericREndM.Value)
+                    Files(iFile).TrimVid.iEndS = CInt(NumericREndS.Value)
 
                 End If
                 ' A start field is disabled when its matching end field is zero and enabled again
@@ -53,8 +53,8 @@ Partial Public Class M3
                 If NumericREndS.Value > 0 Then NumericRStartS.Enabled = True
                 ' A start of 0 with a real range is stored as 1 second. This runs even when the
                 ' values above were not written.
-                If Files(Fiindex).TrimVid.TrimStart = 0 AndAlso Files(Fiindex).TrimVid.TrimEnd > Files(Fiindex).TrimVid.TrimStart Then
-                    Files(Fiindex).TrimVid.TrimStart = 1
+                If Files(iFile).TrimVid.TrimStart = 0 AndAlso Files(iFile).TrimVid.TrimEnd > Files(iFile).TrimVid.TrimStart Then
+                    Files(iFile).TrimVid.TrimStart = 1
                 End If
             End If
         Catch ex As Exception
@@ -132,10 +132,10 @@ Partial Public Class M3
                 fswr.Flush()
                 DemuxList = New DemuxStreamList
                 DemuxList.Name = Files(i).strFileName
-                Dim intTmp As Integer, taglines() As String, taglinetitle As String, taglinelangauge As String
+                Dim intTmp As Integer, taglines() As String, taglinetitle As String, taglinelanguage As String
                 taglines = Nothing
                 taglinetitle = Nothing
-                taglinelangauge = Nothing
+                taglinelanguage = Nothing
                 ' The loop index, not a number read from the tag file name, is the stream number
                 ' used to find "<name>.<index>.avi/.mp3/.ogg/.srt/.sub/.ass".
                 For intTmp = 0 To TagList.Length - 1
@@ -144,7 +144,7 @@ Partial Public Class M3
                     ' Reset per tag file so a title or language never carries over; if a file has
                     ' several matching lines, the last one wins.
                     taglinetitle = Nothing
-                    taglinelangauge = Nothing
+                    taglinelanguage = Nothing
                     taglines = System.IO.File.ReadAllLines(TagList(intTmp).FullName)
                     fswr.Flush()
                     fswr.WriteLine("contents************")
@@ -158,8 +158,8 @@ Partial Public Class M3
                             fswr.Flush()
                         End If
                         If InStr(taglines(k), "LANGUAGE=", CompareMethod.Text) <> 0 Then
-                            taglinelangauge = taglines(k)
-                            fswr.WriteLine("found a language: " & taglinelangauge)
+                            taglinelanguage = taglines(k)
+                            fswr.WriteLine("found a language: " & taglinelanguage)
                             fswr.Flush()
                         End If
                     Next
@@ -210,7 +210,7 @@ Partial Public Class M3
                         DemuxList.Audio(intNewInc).stream = intTmp
                         Dim tagnames() As String
                         ' Audio and subtitle names come from the LANGUAGE= line, not the title.
-                        tagnames = Split(taglinelangauge & "=", "=", , CompareMethod.Binary)
+                        tagnames = Split(taglinelanguage & "=", "=", , CompareMethod.Binary)
                         DemuxList.Audio(intNewInc).name = tagnames(1)
                         fswr.WriteLine("done assigning demuxlist.audio stream properties")
                         fswr.Flush()
@@ -233,7 +233,7 @@ Partial Public Class M3
                         DemuxList.Subtitle(intNewInc) = New DemuxStreamType
                         DemuxList.Subtitle(intNewInc).stream = intTmp
                         Dim tagnames() As String
-                        tagnames = Split(taglinelangauge & "=", "=", , CompareMethod.Binary)
+                        tagnames = Split(taglinelanguage & "=", "=", , CompareMethod.Binary)
                         DemuxList.Subtitle(intNewInc).name = tagnames(1)
                         fswr.WriteLine("done assigning demuxlist.subtitle stream properties")
                         fswr.Flush()

@@ -252,7 +252,7 @@ End Class
             Public Length As Integer
             Public strLength As String
             Public fFps As Double
-            Public fASpect As Double
+            Public fAspect As Double
             Public iResX As Integer
             Public iResY As Integer
             Public iVideoBitrate As Integer
