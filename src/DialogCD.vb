@@ -39,11 +39,11 @@ Public Class DialogCD
         For Each fi As IO.FileInfo In cda
             Dim header() As Byte = IO.File.ReadAllBytes(fi.FullName)
             Dim track As New M3.Track
-            track.a = BitConverter.ToUInt16(header, 22)
+            track.Number = BitConverter.ToUInt16(header, 22)
             Dim iSecs As Integer = BitConverter.ToInt32(header, 32) \ 75
             Tracks.Add(track)
             Lengths.Add(iSecs \ 60 & ":" & Format(iSecs Mod 60, "00"))
-            ListTracks.Items.Add("Track " & Format(track.a, "00") & " (" & Lengths(Lengths.Count - 1) & ")")
+            ListTracks.Items.Add("Track " & Format(track.Number, "00") & " (" & Lengths(Lengths.Count - 1) & ")")
         Next
         If ListTracks.Items.Count > 0 Then ListTracks.SelectedIndex = 0
     End Sub

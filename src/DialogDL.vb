@@ -26,21 +26,21 @@ Public Class DialogDL
         End If
 
         Dim reqFile = CType(WebRequest.Create((strUrl)), HttpWebRequest)
-        Dim resFileStream As HttpWebResponse
+        Dim resFile As HttpWebResponse
         Try
-            resFileStream = CType(reqFile.GetResponse(), HttpWebResponse)
+            resFile = CType(reqFile.GetResponse(), HttpWebResponse)
         Catch ex As WebException
             ' Nothing to download: the dialog closes and the caller finds no file.
             Invoke(New MethodInvoker(AddressOf Close))
             Exit Sub
         End Try
-        Do While resFileStream.StatusDescription = ""
+        Do While resFile.StatusDescription = ""
             Threading.Thread.Sleep(100)
         Loop
 
         uriUpdate = New Uri(strUrl)
-        length = CInt(resFileStream.ContentLength)
-        resFileStream.Close()
+        length = CInt(resFile.ContentLength)
+        resFile.Close()
         ' The dialog's controls change on its own thread (Mono's WinForms is not thread-safe).
         ' A server that gives no length (-1) leaves the bar as it is.
         If length > 0 Then Invoke(New MethodInvoker(Sub() ProgressBar1.Maximum = length))

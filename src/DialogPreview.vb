@@ -93,7 +93,7 @@ Public Class DialogPreview
 
     End Sub
 
-    Private Sub CheckBoxDisableSrc_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxEnableSrc.CheckedChanged
+    Private Sub CheckBoxEnableSrc_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxEnableSrc.CheckedChanged
         If CheckBoxEnableSrc.Checked = False Then
             AxWindowsMediaPlayerSrc.Ctlcontrols.pause()
         End If

@@ -578,13 +578,13 @@ Public Class DialogProfiles
     ''' everything from disk.
     ''' </summary>
     Private Sub ButtonNewProf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonNewProf.Click
-        Dim test As New DialogNewProf
-        test.ShowDialog()
-        If test.DialogResult = System.Windows.Forms.DialogResult.OK Then
+        Dim dlg As New DialogNewProf
+        dlg.ShowDialog()
+        If dlg.DialogResult = System.Windows.Forms.DialogResult.OK Then
             For nv As Integer = 0 To profiles.Length - 1
                 ' Names are compared without case, against defaults as well as user profiles, so
                 ' no two files can differ only in case.
-                If LCase(profiles(nv).strName) = LCase(test.profilename) Then
+                If LCase(profiles(nv).strName) = LCase(dlg.profilename) Then
                     MsgBox("A profile with that name already exists.  Please try again, this time using a unique name.", MsgBoxStyle.Critical)
                     Exit Sub
                 End If
@@ -594,14 +594,14 @@ Public Class DialogProfiles
             ' This local profdir shadows the shared field. Default bases are read from the install
             ' folder; the copy always goes to the shared user folder.
             If Not (profiles(ComboNewProf.SelectedIndex).bDefault) Then profdir = DialogProfiles.profdir
-            FileCopy(profdir & "\" & profiles(ComboNewProf.SelectedIndex).strName & ".m3p", DialogProfiles.profdir & "\" & test.profilename & ".m3p")
+            FileCopy(profdir & "\" & profiles(ComboNewProf.SelectedIndex).strName & ".m3p", DialogProfiles.profdir & "\" & dlg.profilename & ".m3p")
             Me.GetProfiles()
             UpdateProfList()
             ' Selects the new profile in the edit list, which fires
             ' ComboEditProf_SelectedIndexChanged and fills the form.
-            ComboEditProf.SelectedIndex = ComboEditProf.Items.IndexOf(test.profilename)
+            ComboEditProf.SelectedIndex = ComboEditProf.Items.IndexOf(dlg.profilename)
         End If
-        test.Dispose()
+        dlg.Dispose()
     End Sub
 
     ''' <summary>

@@ -437,14 +437,14 @@ Partial Public Class M3
                         n = Files.Length
                     End If
                     ReDim Preserve Files(n)
-                    Files(n) = New File(cdlocal.tracks(x).a & " - " & cdlocal.tracks(x).Album & _
+                    Files(n) = New File(cdlocal.tracks(x).Number & " - " & cdlocal.tracks(x).Album & _
                     " - " & cdlocal.tracks(x).Artist & " - " & cdlocal.tracks(x).Title)
                     Files(n).bIsCD = True
                     Files(n).bHasAudio = True
                     Files(n).strAlbum = cdlocal.tracks(x).Album
                     Files(n).strArtist = cdlocal.tracks(x).Artist
                     Files(n).strTitle = cdlocal.tracks(x).Title
-                    Files(n).iTrackNumber = cdlocal.tracks(x).a
+                    Files(n).iTrackNumber = cdlocal.tracks(x).Number
                     Files(n).strFileName = " [CD] " & cdlocal.tracks(x).Artist & " - " & cdlocal.tracks(x).Title
                     Files(n).strCDdrive = cdlocal.strCDdrive
                     ListBoxFiles.Items.Add(Files(n).strFileName)

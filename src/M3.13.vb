@@ -162,7 +162,7 @@ Partial Public Class M3
         End If
 
     End Sub
-    Private Sub ButtonBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonFileBrowse.Click
+    Private Sub ButtonFileBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonFileBrowse.Click
         Dim i As Integer 'Counter for files selected in browser
         Dim c As Integer 'Counter for files added to list
         Dim s() As String 'Array of filenames

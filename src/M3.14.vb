@@ -222,7 +222,7 @@ End Class
         Public Class Track
             Public Artist As String
             Public Title As String
-            Public a As Integer
+            Public Number As Integer
             Public Album As String
             Public Rip As String
         End Class

@@ -244,21 +244,21 @@ Partial Public Class M3
                                 iSourceHeight = Convert.ToInt32(Mid(strTmp(i), 24, 4))
                             End If
                             If InStr(strTmp(i), "Frame rate") <> 0 Then
-                                Dim strTmpArr As String
-                                strTmpArr = Mid(strTmp(i).Remove(strTmp(i).Length - 4, 4), 24)
-                                strSourceFps = strTmpArr
-                                If InStr(strTmpArr, ".") <> 0 Then
-                                    Dim strTmpStr() As String
-                                    strTmpStr = Split(strTmpArr, ".")
+                                Dim strTmpStr As String
+                                strTmpStr = Mid(strTmp(i).Remove(strTmp(i).Length - 4, 4), 24)
+                                strSourceFps = strTmpStr
+                                If InStr(strTmpStr, ".") <> 0 Then
+                                    Dim strTmpArr() As String
+                                    strTmpArr = Split(strTmpStr, ".")
                                     ' The whole and fractional parts are built separately, so the
                                     ' result does not depend on the culture's decimal separator.
                                     ' For example, "29.970" gives 29 + 970/1000 = 29.97.
-                                    fSourceFps = CInt(strTmpStr(0))
+                                    fSourceFps = CInt(strTmpArr(0))
                                     Dim currentDivider As Double
-                                    currentDivider = 10 ^ strTmpStr(1).Length
-                                    fSourceFps += CInt(strTmpStr(1)) / currentDivider
+                                    currentDivider = 10 ^ strTmpArr(1).Length
+                                    fSourceFps += CInt(strTmpArr(1)) / currentDivider
                                 Else
-                                    fSourceFps = strTmpArr
+                                    fSourceFps = strTmpStr
                                 End If
                             End If
                             If InStr(strTmp(i), "Aspect ratio") <> 0 Then

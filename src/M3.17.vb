@@ -108,17 +108,17 @@ Partial Public Class File
             End If
             ' This value is a height derived from the source width and aspect. Example: 720 /
             ' 1.333 = 540.
-            Dim WidthH As Integer = Files(n).iSourceWidth / Files(n).fSourceAspect
-            If WidthH Mod 2 <> 0 Then
-                WidthH -= 1
+            Dim iHeight As Integer = Files(n).iSourceWidth / Files(n).fSourceAspect
+            If iHeight Mod 2 <> 0 Then
+                iHeight -= 1
             End If
             If Files(n).bHasAudio Then
                 ' With audio, the named clips are resized and dubbed. Without audio, the resize
                 ' works on the implicit last clip.
-                avsw.WriteLine("video = BilinearResize(video," & Files(n).iSourceWidth & "," & WidthH & ")")
+                avsw.WriteLine("video = BilinearResize(video," & Files(n).iSourceWidth & "," & iHeight & ")")
                 avsw.WriteLine("audiodub(video, audio)")
             Else
-                avsw.WriteLine("BilinearResize(" & Files(n).iSourceWidth & "," & WidthH & ")")
+                avsw.WriteLine("BilinearResize(" & Files(n).iSourceWidth & "," & iHeight & ")")
             End If
 
 
@@ -127,16 +127,16 @@ Partial Public Class File
             ' comma decimal separator, the comma would split the AviSynth argument in two, so it
             ' is replaced with a dot. The same is done for fps and sharpen values.
             If Files(n).DVD.iAudioDelay <> 0 Then
-                Dim iAudDelayS As String
+                Dim strAudDelay As String
                 Dim DelayAud As Decimal = Files(n).DVD.iAudioDelay / 1000.0
                 DelayAud = Decimal.Round(DelayAud, 3)
 
-                iAudDelayS = DelayAud
-                If InStr(iAudDelayS, ",") <> 0 Then
-                    Dim a As String() = Split(iAudDelayS, ",")
-                    iAudDelayS = a(0) + "." + a(1)
+                strAudDelay = DelayAud
+                If InStr(strAudDelay, ",") <> 0 Then
+                    Dim a As String() = Split(strAudDelay, ",")
+                    strAudDelay = a(0) + "." + a(1)
                 End If
-                avsw.WriteLine("DelayAudio(" & iAudDelayS & ")")
+                avsw.WriteLine("DelayAudio(" & strAudDelay & ")")
             End If
             ' Turns trim seconds into frame numbers at the source rate, so 10 s at 29.97 fps gives
             ' frame 300. Trimming must come before the fps change. A trim that starts at 0 is
@@ -165,10 +165,10 @@ Partial Public Class File
             'Post Cropping Filters Go Below
 
             avsw.WriteLine("ConvertToYUY2()")
-            Dim iMovieFPS As String = Files(n).Prefs.ivideoFps
-            If InStr(iMovieFPS, ",") <> 0 Then
-                Dim a As String() = Split(iMovieFPS, ",")
-                iMovieFPS = a(0) + "." + a(1)
+            Dim strMovieFPS As String = Files(n).Prefs.ivideoFps
+            If InStr(strMovieFPS, ",") <> 0 Then
+                Dim a As String() = Split(strMovieFPS, ",")
+                strMovieFPS = a(0) + "." + a(1)
             End If
 
             ' If the target is at most two thirds of the source, frames are dropped with
@@ -177,9 +177,9 @@ Partial Public Class File
             If Files(n).Prefs.ivideoFps <> fSourceFps Then
 
                 If (Files(n).Prefs.ivideoFps * 1.5) <= fSourceFps Then
-                    avsw.WriteLine("ChangeFPS(" & iMovieFPS & ")")
+                    avsw.WriteLine("ChangeFPS(" & strMovieFPS & ")")
                 Else
-                    avsw.WriteLine("ConvertFPS(" & iMovieFPS & ")")
+                    avsw.WriteLine("ConvertFPS(" & strMovieFPS & ")")
                 End If
 
             End If
@@ -207,13 +207,13 @@ Partial Public Class File
             End If
             If Prefs.iVidSharpen <> 0 Then
                 Dim fSharpAmount As Double = Prefs.iVidSharpen / 100.0
-                Dim strsharpamt As String = fSharpAmount
-                If InStr(strsharpamt, ",") <> 0 Then
-                    Dim a As String() = Split(strsharpamt, ",")
-                    strsharpamt = a(0) + "." + a(1)
+                Dim strSharpAmount As String = fSharpAmount
+                If InStr(strSharpAmount, ",") <> 0 Then
+                    Dim a As String() = Split(strSharpAmount, ",")
+                    strSharpAmount = a(0) + "." + a(1)
                 End If
 
-                avsw.WriteLine("Sharpen(" & strsharpamt & ")")
+                avsw.WriteLine("Sharpen(" & strSharpAmount & ")")
 
             End If
             If Files(n).DVD.bUseSubs Then avsw.WriteLine("VobSub(""" & Files(n).Prefs.strTempPath & "\dvd\DVDsubs" & """)")
@@ -346,8 +346,8 @@ Partial Public Class File
                     avsw.WriteLine("Crop(" & iCropH & ", 0, -" & iCropH & ", 0)")
                 End If
                 If Prefs.iWidescreen = 1 Then
-                    Dim ivar As Integer = Convert.ToInt16(iCropH * 0.75)
-                    avsw.WriteLine("Addborders(0, " & ivar & ", 0, " & ivar & ")")
+                    Dim iBorder As Integer = Convert.ToInt16(iCropH * 0.75)
+                    avsw.WriteLine("Addborders(0, " & iBorder & ", 0, " & iBorder & ")")
                 End If
             End If
             If Prefs.iWidescreen = 2 And iCropHl > 0 And strFileExtension <> ".wma" Then
@@ -357,18 +357,18 @@ Partial Public Class File
             'Post Cropping Filters Go Below
 
             avsw.WriteLine("ConvertToYUY2()")
-            Dim iMovieFPS As String = Files(n).Prefs.ivideoFps
-            If InStr(iMovieFPS, ",") <> 0 Then
-                Dim a As String() = Split(iMovieFPS, ",")
-                iMovieFPS = a(0) + "." + a(1)
+            Dim strMovieFPS As String = Files(n).Prefs.ivideoFps
+            If InStr(strMovieFPS, ",") <> 0 Then
+                Dim a As String() = Split(strMovieFPS, ",")
+                strMovieFPS = a(0) + "." + a(1)
             End If
 
             If Files(n).Prefs.ivideoFps <> fSourceFps Then
 
                 If (Files(n).Prefs.ivideoFps * 1.5) <= fSourceFps Then
-                    avsw.WriteLine("ChangeFPS(" & iMovieFPS & ")")
+                    avsw.WriteLine("ChangeFPS(" & strMovieFPS & ")")
                 Else
-                    avsw.WriteLine("ConvertFPS(" & iMovieFPS & ")")
+                    avsw.WriteLine("ConvertFPS(" & strMovieFPS & ")")
                 End If
 
             End If
@@ -429,13 +429,13 @@ Partial Public Class File
             End If
             If Prefs.iVidSharpen <> 0 Then
                 Dim fSharpAmount As Double = Prefs.iVidSharpen / 100.0
-                Dim iStrSharpAmount As String = fSharpAmount
-                If InStr(iStrSharpAmount, ",") <> 0 Then
-                    Dim a As String() = Split(iStrSharpAmount, ",")
-                    iStrSharpAmount = a(0) + "." + a(1)
+                Dim strSharpAmount As String = fSharpAmount
+                If InStr(strSharpAmount, ",") <> 0 Then
+                    Dim a As String() = Split(strSharpAmount, ",")
+                    strSharpAmount = a(0) + "." + a(1)
                 End If
 
-                avsw.WriteLine("Sharpen(" & iStrSharpAmount & ")")
+                avsw.WriteLine("Sharpen(" & strSharpAmount & ")")
 
             End If
             ' Lowercasing does not change which file Windows opens. For a .idx file, the

@@ -360,12 +360,12 @@ skipmpg:
             If InStr(LCase(Files(n).strSourceAudCodec), "mpeg") <> 0 And (Files(n).strFileExtension = ".avi" Or Files(n).strFileExtension = ".divx") Then
                 LabelCurProc.Text = "Decoding audio stream..."
                 sProc = "ffmpeg"
-                Dim ac3Param As String
-                ac3Param = " -i """ & Files(n).strSourceFile & """ -f wav """ _
+                Dim wavParam As String
+                wavParam = " -i """ & Files(n).strSourceFile & """ -f wav """ _
                     & Files(n).Prefs.strTempPath & "\temp.wav"""
-                sCommand = "bin\ffmpeg.exe" & ac3Param
+                sCommand = "bin\ffmpeg.exe" & wavParam
                 DebugCommand(sCommand)
-                ProcessRunner("bin\ffmpeg.exe", ac3Param)
+                ProcessRunner("bin\ffmpeg.exe", wavParam)
                 If System.IO.File.Exists(Files(n).Prefs.strTempPath & "\temp.wav") = True Then
                     LabelCurProc.Text = "Normalising audio volume..."
                     sProc = "normalize"

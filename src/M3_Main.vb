@@ -19,7 +19,7 @@ Partial Public Class M3
         If ListBoxFiles.SelectedIndex > -1 Then
 
             Dim i As Integer
-            Dim intFirst As Integer
+            Dim intSelected As Integer
 
             ' One selected file gets the album directly; with several selected, every selected
             ' file gets the same album.
@@ -32,8 +32,8 @@ Partial Public Class M3
 
                 For i = 0 To ListBoxFiles.SelectedIndices.Count - 1
 
-                    intFirst = ListBoxFiles.SelectedIndices.Item(i)
-                    Files(intFirst).strAlbum = TextMusicAlbum.Text
+                    intSelected = ListBoxFiles.SelectedIndices.Item(i)
+                    Files(intSelected).strAlbum = TextMusicAlbum.Text
 
                 Next
             End If
@@ -45,7 +45,7 @@ Partial Public Class M3
         If ListBoxFiles.SelectedIndex > -1 Then
 
             Dim i As Integer
-            Dim intFirst As Integer
+            Dim intSelected As Integer
 
             ' Same single or multi-selection rule as the album. The text is read with Val, so an
             ' empty or non-numeric field gives 0, no track number.
@@ -57,8 +57,8 @@ Partial Public Class M3
             If ListBoxFiles.SelectedIndices.Count > 1 Then
 
                 For i = 0 To ListBoxFiles.SelectedIndices.Count - 1
-                    intFirst = ListBoxFiles.SelectedIndices.Item(i)
-                    Files(intFirst).iTrackNumber = CInt(Val(TextMusicTrack.Text))
+                    intSelected = ListBoxFiles.SelectedIndices.Item(i)
+                    Files(intSelected).iTrackNumber = CInt(Val(TextMusicTrack.Text))
                 Next
 
             End If
@@ -405,7 +405,7 @@ Partial Public Class M3
 
 #Region " Main Tab Control "
 
-    Private Sub ButtonMainConverter_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles ButtonMainConvert.Paint
+    Private Sub ButtonMainConvert_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles ButtonMainConvert.Paint
 
         ' A disabled button marks the panel currently shown. It draws the "on" image lower down;
         ' the enabled button draws the "off" image near the top.
@@ -590,7 +590,7 @@ Partial Public Class M3
 
     End Sub
 
-    Private Sub ComboAdvVidCodec_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboVidCodec.SelectedIndexChanged
+    Private Sub ComboVidCodec_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboVidCodec.SelectedIndexChanged
 
         If ComboMovie.SelectedIndex = 0 Then
             TextVidFps.Text = profiles(Pn).cVidHQ.iFps
@@ -650,7 +650,7 @@ Partial Public Class M3
 
     End Sub
 
-    Private Sub ComboAdvVidCodec_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboVidCodec.Leave
+    Private Sub ComboVidCodec_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboVidCodec.Leave
 
         If bPrefsInit Then UpdatePrefs()
 
