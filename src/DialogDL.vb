@@ -25,7 +25,7 @@ Public Class DialogDL
             bNeroDL = True
         End If
 
-        Dim reqFile = CType(WebRequest.Create((strUrl)), HttpWebRequest)
+        Dim reqFile = CType(WebRequest.Create(strUrl), HttpWebRequest)
         Dim resFile As HttpWebResponse
         Try
             resFile = CType(reqFile.GetResponse(), HttpWebResponse)

@@ -58,7 +58,7 @@ Partial Public Class M3
                     ProgressProcess.Value = iCurFrame
                 Else : ProgressProcess.Value = ProgressProcess.Maximum
                 End If
-                LabelPercent.Text = CType(CInt(ProgressProcess.Value / ProgressProcess.Maximum * 100), String) & "%"
+                LabelPercent.Text = CInt(ProgressProcess.Value / ProgressProcess.Maximum * 100) & "%"
                 time = Now
                 Dim elapsedtime As TimeSpan = time.Subtract(starttime)
                 ' Scales elapsed time by total over done, then removes the part already spent. For
@@ -68,7 +68,7 @@ Partial Public Class M3
                 ' "hh:mm:ss".
                 LabelProgRemT.Text = Mid(remainingtime.ToString(), 1, 8)  ' displays hours, minutes, seconds remaining ticks out otherwise
                 If elapsedtime.TotalSeconds > 1 Then
-                    LabelProgRateFig.Text = CType(System.Convert.ToInt16(iCurFrame / elapsedtime.TotalSeconds), String) & " fps"
+                    LabelProgRateFig.Text = System.Convert.ToInt16(iCurFrame / elapsedtime.TotalSeconds) & " fps"
                 End If
 
             End If
@@ -86,13 +86,11 @@ Partial Public Class M3
                 videoprogress = False
             End If
 
-            Dim gin As String
-            gin = outLine.Data
-            If gin.StartsWith("Importing") Then
+            If outstring.StartsWith("Importing") Then
                 ' Reads two characters at a fixed column, so it depends on the exact layout of
                 ' mp4box's line. The Writing and Splitting lines use their own columns.
-                percentdone = Mid(gin, 36, 2)
-                LabelPercent.Text = CType(percentdone, String) + "%"
+                percentdone = Mid(outstring, 36, 2)
+                LabelPercent.Text = percentdone & "%"
                 If percentdone < 101 Then ProgressProcess.Value = percentdone
                 If videoprogress = True Then
                     LabelCurProc.Text = "Importing video stream..."
@@ -102,9 +100,9 @@ Partial Public Class M3
                 End If
             End If
 
-            If gin.StartsWith("Writing") Then
-                percentdone = Mid(gin, 34, 2)
-                LabelPercent.Text = CType(percentdone, String) + "%"
+            If outstring.StartsWith("Writing") Then
+                percentdone = Mid(outstring, 34, 2)
+                LabelPercent.Text = percentdone & "%"
                 If percentdone < 101 Then ProgressProcess.Value = percentdone
                 If videoprogress = True Then
                     LabelCurProc.Text = "Muxing video stream..."
@@ -114,9 +112,9 @@ Partial Public Class M3
                 End If
             End If
 
-            If gin.StartsWith("Splitting") Then
-                percentdone = Mid(gin, 36, 2)
-                LabelPercent.Text = CType(percentdone, String) + "%"
+            If outstring.StartsWith("Splitting") Then
+                percentdone = Mid(outstring, 36, 2)
+                LabelPercent.Text = percentdone & "%"
                 If percentdone < 101 Then ProgressProcess.Value = percentdone
                 If videoprogress = True Then
                     LabelCurProc.Text = "Splitting video stream..."
@@ -133,7 +131,6 @@ Partial Public Class M3
                 If percentdone = 1 Then starttime = Now
                 Dim timenow As Date = Now
 
-                timenow = Now
                 Dim elapsedtime As TimeSpan = timenow.Subtract(starttime)
                 Dim remainingtime As TimeSpan
                 Try
@@ -144,7 +141,7 @@ Partial Public Class M3
                 If elapsedtime.TotalSeconds > 0.5 Then
                     ' Speed is seconds of source done per elapsed second. For a 600 s source at
                     ' 25% after 50 s, that is 150 / 50, shown as "3x".
-                    LabelProgRateFig.Text = CType(Convert.ToInt32((Files(n).iSourceLength / 100 * percentdone) / elapsedtime.TotalSeconds), String) & "x"
+                    LabelProgRateFig.Text = Convert.ToInt32((Files(n).iSourceLength / 100 * percentdone) / elapsedtime.TotalSeconds) & "x"
                 End If
             End If
 
@@ -174,7 +171,7 @@ Partial Public Class M3
                         ' start countdown of time
                         starttime = Now
                     End If
-                    LabelPercent.Text = CType(iCurDecode, String) + "%"
+                    LabelPercent.Text = iCurDecode & "%"
                     If iCurDecode < 101 Then ProgressProcess.Value = iCurDecode
 
                     time = Now
@@ -190,7 +187,7 @@ Partial Public Class M3
                     End Try
                     LabelProgRemT.Text = Mid(remainingtime.ToString(), 1, 8)  ' displays hours, minutes, seconds remaining ticks out otherwise
                     If elapsedtime.TotalSeconds > 0.5 Then
-                        LabelProgRateFig.Text = CType(Convert.ToInt32((Files(n).iSourceLength / 100 * newpercentage) / elapsedtime.TotalSeconds), String) & "x"
+                        LabelProgRateFig.Text = Convert.ToInt32((Files(n).iSourceLength / 100 * newpercentage) / elapsedtime.TotalSeconds) & "x"
                     End If
                 End If
             End If
@@ -214,7 +211,7 @@ Partial Public Class M3
                         ' 100 of a 100 second source it shows 100 / 102 * 100, about 98%.
                         Dim percentage As Double = iCurFrame / (Files(n).iSourceLength + 2) * 100
                         Dim percentdone As Integer = percentage
-                        LabelPercent.Text = CType(percentdone, String) + "%"
+                        LabelPercent.Text = percentdone & "%"
                         If percentdone < 101 Then ProgressProcess.Value = percentdone
                         time = Now
 
@@ -224,7 +221,7 @@ Partial Public Class M3
                         Dim remainingtime As New TimeSpan(((elapsedtime.Ticks * (100 / percentage)) - elapsedtime.Ticks))
                         LabelProgRemT.Text = Mid(remainingtime.ToString(), 1, 8)  ' displays hours, minutes, seconds remaining ticks out otherwise
                         If elapsedtime.TotalSeconds > 0.5 Then
-                            LabelProgRateFig.Text = CType(Convert.ToInt32((Files(n).iSourceLength / 100 * percentage) / elapsedtime.TotalSeconds), String) & "x"
+                            LabelProgRateFig.Text = Convert.ToInt32((Files(n).iSourceLength / 100 * percentage) / elapsedtime.TotalSeconds) & "x"
                         End If
 
                     End If
@@ -256,7 +253,7 @@ Partial Public Class M3
                     Dim percentdone As Integer
                     cpercentdone = (CurFrame / totalframes) * 100
                     percentdone = cpercentdone
-                    LabelPercent.Text = CType(percentdone, String) + "%"
+                    LabelPercent.Text = percentdone & "%"
                     If percentdone < 101 Then ProgressProcess.Value = percentdone
 
                     time = Now
@@ -269,7 +266,7 @@ Partial Public Class M3
                     End Try
                     LabelProgRemT.Text = Mid(remainingtime.ToString(), 1, 8)  ' displays hours, minutes, seconds remaining ticks out otherwise
                     If elapsedtime.TotalSeconds > 0.5 Then
-                        LabelProgRateFig.Text = CType(Convert.ToInt32((Files(n).iSourceLength / 100 * cpercentdone) / elapsedtime.TotalSeconds), String) & "x"
+                        LabelProgRateFig.Text = Convert.ToInt32((Files(n).iSourceLength / 100 * cpercentdone) / elapsedtime.TotalSeconds) & "x"
                     End If
                 End If
             End If
@@ -289,7 +286,7 @@ Partial Public Class M3
                         ' start countdown of time
                         starttime = Now
                     End If
-                    LabelPercent.Text = CType(percentdone, String) + "%"
+                    LabelPercent.Text = percentdone & "%"
                     If percentdone < 101 Then ProgressProcess.Value = percentdone
                     time = Now
                     Dim elapsedtime As TimeSpan = time.Subtract(starttime)
@@ -300,7 +297,7 @@ Partial Public Class M3
                     End Try
                     LabelProgRemT.Text = Mid(remainingtime.ToString(), 1, 8)  ' displays hours, minutes, seconds remaining ticks out otherwise
                     If elapsedtime.TotalSeconds > 0.5 Then
-                        LabelProgRateFig.Text = CType(Convert.ToInt32((Files(n).iSourceLength / 100 * preP) / elapsedtime.TotalSeconds), String) & "x"
+                        LabelProgRateFig.Text = Convert.ToInt32((Files(n).iSourceLength / 100 * preP) / elapsedtime.TotalSeconds) & "x"
                     End If
                 End If
             End If
@@ -318,7 +315,7 @@ Partial Public Class M3
                         ' start countdown of time
                         starttime = Now
                     End If
-                    LabelPercent.Text = CType(percentdone, String) + "%"
+                    LabelPercent.Text = percentdone & "%"
                     If percentdone < 101 Then ProgressProcess.Value = percentdone
                     time = Now
                     Dim elapsedtime As TimeSpan = time.Subtract(starttime)
@@ -329,7 +326,7 @@ Partial Public Class M3
                     End Try
                     LabelProgRemT.Text = Mid(remainingtime.ToString(), 1, 8)  ' displays hours, minutes, seconds remaining ticks out otherwise
                     If elapsedtime.TotalSeconds > 0.5 Then
-                        LabelProgRateFig.Text = CType(Convert.ToInt32((Files(n).iSourceLength / 100 * preP) / elapsedtime.TotalSeconds), String) & "x"
+                        LabelProgRateFig.Text = Convert.ToInt32((Files(n).iSourceLength / 100 * preP) / elapsedtime.TotalSeconds) & "x"
                     End If
                 End If
             End If
@@ -346,7 +343,7 @@ Partial Public Class M3
                         ' start countdown of time
                         starttime = Now
                     End If
-                    LabelPercent.Text = CType(percentdone, String) + "%"
+                    LabelPercent.Text = percentdone & "%"
                     If percentdone < 101 Then ProgressProcess.Value = percentdone
                     time = Now
                     Dim elapsedtime As TimeSpan = time.Subtract(starttime)
@@ -358,7 +355,7 @@ Partial Public Class M3
                     End Try
                     LabelProgRemT.Text = Mid(remainingtime.ToString(), 1, 8)  ' displays hours, minutes, seconds remaining ticks out otherwise
                     If elapsedtime.TotalSeconds > 0.5 Then
-                        LabelProgRateFig.Text = CType(Convert.ToInt32((Files(n).iSourceLength / 100 * preP) / elapsedtime.TotalSeconds), String) & "x"
+                        LabelProgRateFig.Text = Convert.ToInt32((Files(n).iSourceLength / 100 * preP) / elapsedtime.TotalSeconds) & "x"
                     End If
                 End If
             End If
@@ -383,7 +380,7 @@ Partial Public Class M3
                         starttime = Now
                     End If
 
-                    LabelPercent.Text = CType(percentdone, String) + "%"
+                    LabelPercent.Text = percentdone & "%"
                     If percentdone < 101 Then ProgressProcess.Value = percentdone
                     time = Now
 
@@ -396,7 +393,7 @@ Partial Public Class M3
                     End Try
                     LabelProgRemT.Text = Mid(remainingtime.ToString(), 1, 8)  ' displays hours, minutes, seconds remaining ticks out otherwise
                     If elapsedtime.TotalSeconds > 1 Then
-                        LabelProgRateFig.Text = CType(System.Convert.ToInt16(CurFrame / elapsedtime.TotalSeconds), String) & " fps"
+                        LabelProgRateFig.Text = System.Convert.ToInt16(CurFrame / elapsedtime.TotalSeconds) & " fps"
                     End If
 
                 End If
@@ -416,7 +413,7 @@ Partial Public Class M3
                         ' start countdown of time
                         starttime = Now
                     End If
-                    LabelPercent.Text = CType(iCurDecode, String) + "%"
+                    LabelPercent.Text = iCurDecode & "%"
                     If iCurDecode < 101 Then ProgressProcess.Value = iCurDecode
 
                     time = Now
@@ -429,7 +426,7 @@ Partial Public Class M3
                     End Try
                     LabelProgRemT.Text = Mid(remainingtime.ToString(), 1, 8)  ' displays hours, minutes, seconds remaining ticks out otherwise
                     If elapsedtime.TotalSeconds > 0.5 Then
-                        LabelProgRateFig.Text = CType(Convert.ToInt32((Files(n).iSourceLength / 100 * newpercentage) / elapsedtime.TotalSeconds), String) & "x"
+                        LabelProgRateFig.Text = Convert.ToInt32((Files(n).iSourceLength / 100 * newpercentage) / elapsedtime.TotalSeconds) & "x"
                     End If
                 End If
             End If
@@ -485,7 +482,7 @@ Partial Public Class M3
                         ' start countdown of time
                         starttime = Now
                     End If
-                    LabelPercent.Text = CType(iCurDecode, String) + "%"
+                    LabelPercent.Text = iCurDecode & "%"
                     If iCurDecode < 101 Then ProgressProcess.Value = iCurDecode
 
                     time = Now
@@ -498,7 +495,7 @@ Partial Public Class M3
                     End Try
                     LabelProgRemT.Text = Mid(remainingtime.ToString(), 1, 8)  ' displays hours, minutes, seconds remaining ticks out otherwise
                     If elapsedtime.TotalSeconds > 0.5 Then
-                        LabelProgRateFig.Text = CType(Convert.ToInt32((Files(n).iSourceLength / 100 * newpercentage) / elapsedtime.TotalSeconds), String) & "x"
+                        LabelProgRateFig.Text = Convert.ToInt32((Files(n).iSourceLength / 100 * newpercentage) / elapsedtime.TotalSeconds) & "x"
                     End If
                 End If
             End If

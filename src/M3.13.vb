@@ -237,7 +237,6 @@ Partial Public Class M3
         UpdatePrefs()
     End Sub
     Private Sub ButtonClearFiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonClearFiles.Click
-        Dim i As Integer = 0
         ' With Files set to Nothing, the empty list box sends the next browse down the branch that
         ' allocates a fresh array.
         Files = Nothing

@@ -408,9 +408,6 @@ End Class
                     strOutFile = strFileName.Remove(strFileName.Length - i, i)
                 End If
 
-                Prefs = New Preferences
-                ' Prefs ends up as M3.PrefsAll, so the object created on the line above is not
-                ' kept.
                 Prefs = M3.PrefsAll
                 TrimVid = New VideoClip
             End Sub
@@ -446,7 +443,7 @@ End Class
                 End If
                 ' The sum of both crops is made even next. For the DVD example that is 90+50 =
                 ' 140.
-                iCropHl = Convert.ToInt32(iCropH + iCropVl)
+                iCropHl = iCropH + iCropVl
                 If iCropHl Mod 2 = 1 Then iCropHl -= 1
                 If iCropHl < 0 Then iCropHl = 0
                 If iCropVl Mod 2 = 1 Then iCropVl -= 1

@@ -248,26 +248,24 @@ Partial Public Class File
             End If
             If strFileExtension = ".avi" Or strFileExtension = ".divx" Then
                 Dim bCoded As Boolean
-                Dim avi As String
-                avi = strSourceFile
                 avsw.WriteLine("LoadPlugin(""" & Homedir & "\Plugins\DirectShowSource.dll"")")
                 bCoded = True
                 ' bCoded makes sure the plain loader is used only when neither special case
                 ' applies. MPEG audio in an AVI is dropped (audio=false). AC3 audio comes from the
                 ' demuxed tempmpg.ac3.
                 If InStr(LCase(strSourceAudCodec), "mpeg") Then
-                    avsw.WriteLine("DirectShowSource(""" & avi & """, audio=false, fps=" & strSourceFps & ", convertfps=true)")
+                    avsw.WriteLine("DirectShowSource(""" & strSourceFile & """, audio=false, fps=" & strSourceFps & ", convertfps=true)")
                     bCoded = False
                 End If
                 If InStr(LCase(strSourceAudCodec), "ac3") Then
                     avsw.WriteLine("LoadPlugin(""" & Homedir & "\Plugins\NicAudio.dll"")")
-                    avsw.WriteLine("video = DirectShowSource(""" & avi & """, audio=false, fps=" & strSourceFps & ", convertfps=true)")
+                    avsw.WriteLine("video = DirectShowSource(""" & strSourceFile & """, audio=false, fps=" & strSourceFps & ", convertfps=true)")
                     avsw.WriteLine("audio = nicac3Source(""" & Files(n).Prefs.strTempPath & "\tempmpg.ac3"", 2)")
                     avsw.WriteLine("AudioDub(video, audio)")
                     bCoded = False
                 End If
                 If bCoded Then
-                    avsw.WriteLine("DirectShowSource(""" & avi & """, fps=" & strSourceFps & ", convertfps=true)")
+                    avsw.WriteLine("DirectShowSource(""" & strSourceFile & """, fps=" & strSourceFps & ", convertfps=true)")
                 End If
             End If
             If strFileExtension = ".mpg" Or strFileExtension = ".mpeg" Or strFileExtension = ".dat" Then

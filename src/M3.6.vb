@@ -501,7 +501,7 @@ Partial Public Class M3
                 ' Seconds are split into minutes and remainder, e.g. 252 s gives 12 secs and (252
                 ' - 12) / 60 = 4 Mins.
                 Dim sec As Integer = Files(i).iSourceLength Mod 60
-                LabelILength2.Text = CDbl((Files(i).iSourceLength - sec) / 60) & " Mins " & sec & " secs"
+                LabelILength2.Text = (Files(i).iSourceLength - sec) / 60 & " Mins " & sec & " secs"
             End If
 
             If Files(i).bHasVideo = True Then

@@ -74,7 +74,6 @@ Partial Public Class M3
         oDebug.WriteLine("ASPECT IS CURRENTLY:" & Files(n).fSourceAspect)
         Files(n).WriteAVS(False)
         DebugAVS()
-        Dim sAVS As String = """" & Files(n).Prefs.strTempPath & "temp.avs"""
         If Files(n).strFileExtension = ".wmv" Then
             ' Or evaluates both sides. FileLen is a Long and / gives a Double, so a zero length
             ' gives infinity instead of throwing, and the first test alone triggers the fix.
@@ -510,9 +509,7 @@ skipmpg:
         End If
 
 
-        Dim Batch As Boolean
         If Files(n).Prefs.iVideoSplit > 0 Then
-            Batch = True
             ProgressFile.Increment(1)
             Dim iSecs As Integer
             iSecs = Files(n).Prefs.iVideoSplit * 60
